@@ -462,9 +462,9 @@ Partial Public Class CallTransactionWorkbookHandler
                         'Set standard file name
                         SaveFileDialog.FileName = UsersHeaderText
                         SaveFileDialog.Filter = "Excel Workbook (*.xlsx)|*.xlsx"
-                        ' If Item reports False for the save directory setting, My Documents is
+                        ' If no save directory setting is stored, My Documents is
                         ' stored as the default before it is read back.
-                        If Not Globals.ThisAddIn.UserSettings.Item(UserSettings.Key.DefaultSaveDirectory) Then
+                        If Not Globals.ThisAddIn.UserSettings(UserSettings.Key.DefaultSaveDirectory) Then
                             Globals.ThisAddIn.UserSettings.SetParameter(UserSettings.Key.DefaultSaveDirectory, Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
                         End If
                         SaveFileDialog.InitialDirectory = Globals.ThisAddIn.UserSettings.GetParameter(UserSettings.Key.DefaultSaveDirectory)

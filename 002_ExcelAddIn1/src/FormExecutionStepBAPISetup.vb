@@ -102,7 +102,7 @@ Public Class FormExecutionStepBAPISetup
 
         End If
 
-        Dim exceptionsList As List(Of ExceptionText) = FunctionCallMetadata.GetRrcExceptions(ExecutionStepBAPI.BAPIName)
+        Dim exceptionsList As List(Of RfcAbapExceptionMetadata) = FunctionCallMetadata.GetRrcExceptions(ExecutionStepBAPI.BAPIName)
 
         ' Name and description are only filled in when blank, so a reload does not overwrite what
         ' the user typed.

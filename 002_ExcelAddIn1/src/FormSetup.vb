@@ -750,7 +750,7 @@ Public Class FormSetup
             Else
                 systemNumberErrorProvider.SetError(TextBoxSystemNumber, String.Empty)
                 'format number field to 2 digit
-                TextBoxSystemNumber.Text = Right("00" & TextBoxSystemNumber.Text, 2)
+                TextBoxSystemNumber.Text = Strings.Right("00" & TextBoxSystemNumber.Text, 2)
                 CheckSave = True
             End If
         Else

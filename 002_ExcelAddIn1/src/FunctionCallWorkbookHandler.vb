@@ -107,7 +107,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
     ''' keeps its previous content, which may be Nothing.
     ''' </summary>
     Private Sub ReadFunctionStepsList()
-        If ExcelHelper.ValueString(WksFunctionStepList(HEADER1_CELL)) <> String.Empty Then
+        If ExcelHelper.ValueString(WksFunctionStepList.Range(HEADER1_CELL)) <> String.Empty Then
 
             Dim FunctionStepsListDataTable As DataTable = ExcelHelper.ReadTable(WksFunctionStepList)
             FunctionStepsList = FunctionStepLine.FunctionStepDataTableToList(FunctionStepsListDataTable)
@@ -321,11 +321,11 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                     ' it, so then no description is written and nothing is saved.
                     Dim XName As String = InputBox("Please enter a description for this template", , FunctionStepsList.First.IsFixedValue & " enter your own description here")
 
-                    WksCell = WksData(HEADER1_CELL)
+                    WksCell = WksData.Range(HEADER1_CELL)
                     WksCell.Value = XName
 
                     If SkipWarning Then
-                        WksCell2 = WksData(HEADER2_CELL)
+                        WksCell2 = WksData.Range(HEADER2_CELL)
                         WksCell2.Value = "Fields with yellow header will remain unchanged in SAP if left blank in this file."
 
                     End If
@@ -360,11 +360,11 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                     ' With RegenerateAll, only the description and the yellow-field note are
                     ' written. No save dialog is shown.
                     Dim XName As String = InputBox("Please enter a description for this recording", , FunctionStepsList.First.IsFixedValue & " enter your own description here")
-                    WksCell = WksData(HEADER1_CELL)
+                    WksCell = WksData.Range(HEADER1_CELL)
                     WksCell.Value = XName
 
                     If SkipWarning Then
-                        WksCell2 = WksData(HEADER2_CELL)
+                        WksCell2 = WksData.Range(HEADER2_CELL)
                         WksCell2.Value = "Fields with yellow header will remain unchanged in SAP if left blank in this file."
 
                     End If
@@ -418,7 +418,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
             'Determine the column number of the messagecolumn
             Dim MessageCell As Microsoft.Office.Interop.Excel.Range = Nothing
             Try
-                MessageCell = WksData("MessageFromSAP")
+                MessageCell = WksData.Range("MessageFromSAP")
                 MessageColumn = MessageCell.Column
 
             Catch ex As Exception
@@ -525,10 +525,10 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
 
                                             'Gets the datacolumn for the rowfield
                                             Try
-                                                DataRange = WksData(FunctionStepLine.DataName)
+                                                DataRange = WksData.Range(FunctionStepLine.DataName)
                                             Catch ex As Exception
                                                 Try
-                                                    DataRange = WksData("Header" & FunctionStepLine.DataName)
+                                                    DataRange = WksData.Range("Header" & FunctionStepLine.DataName)
                                                 Catch ex2 As Exception
                                                     MsgBox("Not able to find data column with header name " & FunctionStepLine.DataName, MsgBoxStyle.Critical)
                                                     Return
@@ -609,10 +609,10 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                                                 ' DataName, then by "Header" plus DataName. If
                                                 ' neither exists, the whole run is cancelled and the
                                                 ' Finally block still restores Excel.
-                                                DataRange = WksData(FunctionStepLine.DataName)
+                                                DataRange = WksData.Range(FunctionStepLine.DataName)
                                             Catch ex As Exception
                                                 Try
-                                                    DataRange = WksData("Header" & FunctionStepLine.DataName)
+                                                    DataRange = WksData.Range("Header" & FunctionStepLine.DataName)
                                                 Catch ex2 As Exception
                                                     MsgBox("Not able to find data column with header name " & FunctionStepLine.DataName, MsgBoxStyle.Critical)
                                                     Return
@@ -682,10 +682,10 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
 
                                                     'Gets the datacolumn for the rowfield
                                                     Try
-                                                        DataRange = WksData(FunctionStepLine.DataName)
+                                                        DataRange = WksData.Range(FunctionStepLine.DataName)
                                                     Catch ex As Exception
                                                         Try
-                                                            DataRange = WksData("Header" & FunctionStepLine.DataName)
+                                                            DataRange = WksData.Range("Header" & FunctionStepLine.DataName)
                                                         Catch ex2 As Exception
                                                             MsgBox("Not able to find data column with header name " & FunctionStepLine.DataName, MsgBoxStyle.Critical)
                                                             Return
@@ -844,7 +844,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                         Dim DataCell As Microsoft.Office.Interop.Excel.Range = Nothing
 
                         Try
-                            DataRange = WksData(ReturnFunctionStep.DataName)
+                            DataRange = WksData.Range(ReturnFunctionStep.DataName)
                             DataCell = ExcelHelper.Cell(WksData, RowNumber, DataRange.Column)
 
                             ' Values of type "D" are converted with CDate so that Excel stores a

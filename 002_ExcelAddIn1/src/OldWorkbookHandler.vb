@@ -71,7 +71,7 @@ Partial Public Class OldWorkbookHandler
 
         ' With an empty header cell BDCList is not replaced, so it keeps its earlier value or
         ' stays Nothing.
-        If ExcelHelper.ValueString(WksBDC(HEADER1_CELL)) = String.Empty Then Return
+        If ExcelHelper.ValueString(WksBDC.Range(HEADER1_CELL)) = String.Empty Then Return
 
         Dim RowIndex As Integer = -3, ColumnIndex As Integer
 
@@ -147,7 +147,7 @@ Partial Public Class OldWorkbookHandler
         Dim CurrentCell As Excel.Range = Nothing
         Try
 
-            CurrentCell = WksData(HEADER1_CELL)
+            CurrentCell = WksData.Range(HEADER1_CELL)
             ' An empty cell has no Value, so the exception path returns Nothing.
             Return CurrentCell.Value.ToString
         Catch
