@@ -933,6 +933,9 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
 
     Public Sub ShowEditScreen()
 
+        Dim F As New FormFunctionSteps(If(FunctionStepsList, New List(Of FunctionStepLine)))
+        F.ShowDialog()
+        If F.ChangesAccepted Then WriteFunctionSteps(F.FunctionStepsList)
 
     End Sub
 

@@ -1,0 +1,40 @@
+''' <summary>
+''' Edits the step list of an RFC workbook in a grid over FunctionStepLine's table: rows can be
+''' changed, added and deleted. Save hands the edited list back through FunctionStepsList and
+''' ChangesAccepted; Cancel (or closing the form) drops the edits.
+''' </summary>
+Public Class FormFunctionSteps
+
+    Private StepTable As DataTable
+
+    Public Property ChangesAccepted As Boolean
+
+    Public Property FunctionStepsList As List(Of FunctionStepLine)
+
+    Public Sub New(ByVal FunctionStepsList As List(Of FunctionStepLine))
+        InitializeComponent()
+        Me.FunctionStepsList = FunctionStepsList
+        StepTable = FunctionStepLine.FunctionStepListToDataTable(FunctionStepsList)
+    End Sub
+
+    Private Sub FormFunctionSteps_Load(sender As Object, e As EventArgs) Handles Me.Load
+        DataGridView1.DataSource = StepTable
+        ' Sets the Excel pointer back to default once the grid is filled.
+        Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
+    End Sub
+
+    Private Sub ButtonSave_Click(sender As Object, e As EventArgs) Handles ButtonSave.Click
+        ' The cell and row being edited are committed first, so the last edit is not lost.
+        DataGridView1.EndEdit()
+        BindingContext(StepTable).EndCurrentEdit()
+        FunctionStepsList = FunctionStepLine.FunctionStepDataTableToList(StepTable)
+        ChangesAccepted = True
+        Me.Close()
+    End Sub
+
+    Private Sub ButtonCancel_Click(sender As Object, e As EventArgs) Handles ButtonCancel.Click
+        ChangesAccepted = False
+        Me.Close()
+    End Sub
+
+End Class

@@ -1,0 +1,184 @@
+Imports System.IO
+Imports ExcelAddIn1
+Imports SAP.Middleware.Connector
+Imports Excel = Microsoft.Office.Interop.Excel
+
+' J13 (RFC to SAP > Upload selection) and J14 (RFC to SAP > Edit) from the ribbon of the loaded add-in, on RFC workbooks
+' made here (sheets Data, FunctionStepList, Parameters), and the rules of SAP_RFC_clientNETCon.CallRFC they rest on,
+' against the SAP stand-in's function module Z_ORDER_CREATE.
+Public Class RfcTests
+    Implements IDisposable
+
+    Private Const ConnectionName = "RfcTests"
+
+    ' The order steps: "ActionType|Parameter|Value|DataName|Flags", flags D data field, K header key, S loop start,
+    ' E loop end. Rows with the same sold-to party and purchase order form one order, each row adds an item.
+    Private Shared ReadOnly OrderSteps As String() = {
+        "CreateFunction|Z_ORDER_CREATE", "AddExport|ORDER_TYPE", "AddValue||OR",
+        "AddExport|HEADER", "AddValue|SOLD_TO||SoldTo|DK", "AddValue|PURCH_NO||PurchNo|DK", "AddValue|REQ_DATE||ReqDate|D",
+        "AddTable|ITEMS", "AddTableRow||||S", "AddValue|MATERIAL||Material|D", "AddValue|QUANTITY||Quantity|D",
+        "Execute|Z_ORDER_CREATE|||E", "GetImport|ORDER_NUMBER", "GetValue|||OrderNumber", "GetImport|RETURN", "GetValue|MESSAGE||Result"}
+
+    ' Data columns from A, header row 5: A is the message column, B is found through the name Header<DataName>.
+    Private Shared ReadOnly DataNames As String() = {"MessageFromSAP", "HeaderSoldTo", "PurchNo", "ReqDate", "Material", "Quantity", "OrderNumber", "Result"}
+
+    Public Sub New()
+        Host.Program.Start()
+        Dim Connections = Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections
+        If Not Connections.ContainsKey(ConnectionName) Then
+            Connections.Add(ConnectionName, New Connection With {.Name = ConnectionName, .Host = "sapdev", .SystemNumber = "00"})
+        End If
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections.Remove(ConnectionName)
+        Globals.ThisAddIn.SAPDestinationConfigurationNETCon.SaveSetup()
+    End Sub
+
+    Private Shared Function Steps(Lines As IEnumerable(Of String)) As List(Of FunctionStepLine)
+        Return Lines.Select(Function(l)
+                                Dim p = (l & "||||").Split("|"c)
+                                Return New FunctionStepLine With {.ActionType = p(0), .Parameter = p(1), .Value = p(2), .DataName = p(3),
+                                    .IsDataField = p(4).Contains("D"), .HeaderKey = p(4).Contains("K"), .LoopStart = p(4).Contains("S"), .LoopEnd = p(4).Contains("E")}
+                            End Function).ToList()
+    End Function
+
+    ''' <summary>Makes an RFC workbook with these steps and data rows (from row 6, column B), saves it and opens it as a user does.</summary>
+    Private Shared Function OpenRfcWorkbook(StepList As List(Of FunctionStepLine), ParamArray Rows As Object()()) As Excel.Workbook
+        Dim Wb = App.Workbooks.Add()
+        Dim Data As Excel.Worksheet = Wb.Worksheets(1)
+        Data.Name = "Data"
+        Wb.Worksheets.Add().Name = "Parameters"
+        Dim StepSheet = Wb.Worksheets.Add()
+        StepSheet.Name = "FunctionStepList"
+        ExcelHelper.WriteTable(StepSheet, FunctionStepLine.FunctionStepListToDataTable(StepList))
+        For c = 1 To DataNames.Length
+            ExcelHelper.Cell(Data, 5, c).Value = DataNames(c - 1)
+            Wb.Names.Add("Data!" & DataNames(c - 1), ExcelHelper.Cell(Data, 5, c))
+        Next
+        For r = 0 To Rows.Length - 1
+            For c = 0 To Rows(r).Length - 1
+                ExcelHelper.Cell(Data, 6 + r, 2 + c).Value = Rows(r)(c)
+            Next
+        Next
+        Dim File = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".xlsx")
+        Wb.SaveAs(File)
+        Wb.Close()
+        Return App.Workbooks.Open(File)
+    End Function
+
+    ''' <summary>Answers LoginFormNETCon with a valid logon on the test connection.</summary>
+    Private Shared Function LogOn(Form As Form) As Boolean
+        Dim Login = TryCast(Form, LoginFormNETCon)
+        If Login Is Nothing Then Return False
+        Login.ConnectionList.SelectedValue = Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections(ConnectionName)
+        Login.TextBoxUserName.Text = "ALICE"
+        Login.TextBoxClient.Text = "100"
+        Login.TextBoxLanguage.Text = "EN"
+        Login.TextBoxPassword.Text = "Welcome1"
+        Login.OK.PerformClick()
+        Return True
+    End Function
+
+    Private Shared Function Run(Wb As Excel.Workbook, Selection As String) As Excel.Worksheet
+        Dim Data As Excel.Worksheet = Wb.Worksheets("Data")
+        App.Selection = Data.Range(Selection)
+        ClickRibbon("ButtonExecuteRFC", AddressOf LogOn)
+        Return Data
+    End Function
+
+    Private Shared Function Column(Data As Excel.Worksheet, Row As Integer, DataName As String) As String
+        Return ExcelHelper.CellValueString(Data, Row, Array.IndexOf(DataNames, DataName) + 1)
+    End Function
+
+    Private Shared Function Colour(Data As Excel.Worksheet, Row As Integer) As Integer
+        Return CInt(ExcelHelper.Cell(Data, Row, 1).Interior.ColorIndex)
+    End Function
+
+    Private Shared Sub Close(Wb As Excel.Workbook)
+        Dim File = Wb.FullName
+        Wb.Close()
+        IO.File.Delete(File)
+    End Sub
+
+    <Fact>
+    Public Sub J13_UploadSelectionCreatesOneOrderPerHeaderKeyAndWritesResultsBack()
+        Dim Wb = OpenRfcWorkbook(Steps(OrderSteps),
+                                 {"100123", "PO-1", New Date(2025, 4, 1), "M-1", 2},
+                                 {"100123", "PO-1", New Date(2025, 4, 1), "M-2", 3.5},
+                                 {"100200", "PO-2", New Date(2025, 5, 2), "M-3", 1})
+        Try
+            Dim Data = Run(Wb, "B6:C8")
+            Assert.Equal({"SAP RFC Call completed", "", "SAP RFC Call completed"}, {6, 7, 8}.Select(Function(r) Column(Data, r, "MessageFromSAP")))
+            Assert.Equal({4, 4}, {Colour(Data, 6), Colour(Data, 8)})
+            Dim Number = CLng(Column(Data, 6, "OrderNumber"))
+            Assert.Equal({"Order " & Number & " for 100123 created with 2 items", "", "Order " & (Number + 1) & " for 100200 created with 1 items"},
+                         {6, 7, 8}.Select(Function(r) Column(Data, r, "Result")))
+            Assert.Equal(CStr(Number + 1), Column(Data, 8, "OrderNumber"))
+        Finally
+            Close(Wb)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J14_EditSavesTheStepGridToTheStepSheetAndCancelDropsIt()
+        Dim Wb = OpenRfcWorkbook(Steps(OrderSteps))
+        Dim StepSheet As Excel.Worksheet = Wb.Worksheets("FunctionStepList")
+        Dim Edit = Function(Button As String) New Func(Of Form, Boolean)(
+            Function(Form)
+                Dim Editor = TryCast(Form, FormFunctionSteps)
+                If Editor Is Nothing Then Return False
+                Assert.Equal(OrderSteps.Length, Editor.DataGridView1.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+                Editor.DataGridView1.Rows(2).Cells("Value").Value = "RE"
+                ' The last step is deleted as the Delete key does it on a selected row.
+                Editor.DataGridView1.ClearSelection()
+                Editor.DataGridView1.Rows(OrderSteps.Length - 1).Selected = True
+                GetType(DataGridView).GetMethod("ProcessDeleteKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Editor.DataGridView1, {Keys.Delete})
+                Return Press(Editor, Button)
+            End Function)
+        Try
+            ClickRibbon("ButtonEditFunction", Edit("ButtonCancel"))
+            Assert.Equal(Steps(OrderSteps).Select(Function(s) s.Value), FunctionStepLine.FunctionStepDataTableToList(ExcelHelper.ReadTable(StepSheet)).Select(Function(s) s.Value))
+            ClickRibbon("ButtonEditFunction", Edit("ButtonSave"))
+            Dim Saved = FunctionStepLine.FunctionStepDataTableToList(ExcelHelper.ReadTable(StepSheet))
+            Assert.Equal(OrderSteps.Take(OrderSteps.Length - 1).Select(Function(s) s.Split("|"c)(0)), Saved.Select(Function(s) s.ActionType))
+            Assert.Equal("RE", Saved(2).Value)
+            Assert.True(Saved(4).IsDataField AndAlso Saved(4).HeaderKey)
+        Finally
+            Close(Wb)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CallRfcFillsScalarStructureAndTableAndReadsResultsUntilTheLastRow()
+        Dim Parameters As New RfcConfigParameters From {
+            {RfcConfigParameters.AppServerHost, "sapdev"}, {RfcConfigParameters.SystemNumber, "00"}, {RfcConfigParameters.User, "ALICE"},
+            {RfcConfigParameters.Password, "Welcome1"}, {RfcConfigParameters.Client, "100"}, {RfcConfigParameters.Language, "EN"}}
+        Dim StepList = Steps({"CreateFunction|Z_ORDER_CREATE", "AddExport|ORDER_TYPE", "AddValue|IGNORED|OR", "AddExport|HEADER",
+                              "AddValue|SOLD_TO|100300", "AddTable|ITEMS", "AddTableRow", "AddValue|MATERIAL|M-1", "AddValue|QUANTITY|2",
+                              "Execute", "GetImport|ITEM_COUNT", "GetValue", "GetImport|RETURN", "GetValue|MESSAGE",
+                              "GetTable|ITEMS", "GetTableRow", "GetValue|ITEM_NO", "GetTableRow", "GetValue|ITEM_NO|unchanged"})
+        Dim Result = New SAP_RFC_clientNETCon(RfcDestinationManager.GetDestination(Parameters)).CallRFC(StepList, Nothing)
+        Assert.False(Result.ExceptionRaised, Result.ExceptionText)
+        Dim Values = Result.Result.Where(Function(s) s.ActionType = "GetValue").Select(Function(s) s.Value).ToList()
+        Assert.Matches("^Order \d+ for 100300 created with 1 items$", Values(1))
+        Assert.Equal({"1", "000010", "unchanged"}, {Values(0), Values(2), Values(3)})
+    End Sub
+
+    <Fact>
+    Public Sub FailingExecuteTurnsTheMessageCellRedWithItsMessage()
+        Dim Wb = OpenRfcWorkbook(Steps({"CreateFunction|Z_ORDER_CREATE", "AddExport|ORDER_TYPE", "AddValue||OR", "Execute|Z_ORDER_CREATE",
+                                        "GetImport|ORDER_NUMBER", "GetValue|||OrderNumber"}), {"100123"})
+        Try
+            Dim Data = Run(Wb, "B6")
+            Assert.Equal("Failed to Execute functionZ_ORDER_CREATE" & vbLf &
+                         "CALL_FUNCTION_PARM_MISSING: mandatory parameter HEADER of function module Z_ORDER_CREATE was not supplied",
+                         Column(Data, 6, "MessageFromSAP"))
+            Assert.Equal(3, Colour(Data, 6))
+            Assert.Equal("", Column(Data, 6, "OrderNumber"))
+        Finally
+            Close(Wb)
+        End Try
+    End Sub
+
+End Class

@@ -1,0 +1,111 @@
+' Shared test harness: starts the add-in once through the host example (which stands in for Excel's part), clicks
+' ribbon controls, and answers the modal dialogs an action opens (ShowDialog, MsgBox, MessageBox, InputBox).
+' Under Mono a MessageBox is a Form in Application.OpenForms (type MessageBox+MessageBoxForm, caption in Text, message in
+' its private field msgbox_text, unnamed Buttons "OK"/"Yes"/"No"/"Cancel"); an InputBox is a plain Form with a Label,
+' an unnamed TextBox and OK/Cancel buttons; Open/Save/Folder dialogs are CommonDialog+DialogForm (see ChooseFile).
+Imports System.Reflection
+Imports Excel = Microsoft.Office.Interop.Excel
+
+Public Module TestHost
+
+    ''' <summary>The Excel stand-in's Application with the add-in started (once per test run).</summary>
+    Public ReadOnly Property App As Excel.Application
+        Get
+            Return Host.Program.Start()
+        End Get
+    End Property
+
+    Friend ReadOnly Property Ribbon As ExcelAddIn1.Ribbon1
+        Get
+            Host.Program.Start()
+            Return ExcelAddIn1.Globals.Ribbons.Ribbon1
+        End Get
+    End Property
+
+    ''' <summary>Clicks the ribbon control of that Name, answering its dialogs; returns the message box texts shown.</summary>
+    Public Function ClickRibbon(controlName As String, Optional handler As Func(Of Form, Boolean) = Nothing) As List(Of String)
+        Dim control = Ribbon.Tabs.SelectMany(Function(t) t.Groups).SelectMany(Function(g) g.Items).Single(Function(c) c.Name = controlName)
+        Return Answer(AddressOf control.PerformClick, handler)
+    End Function
+
+    Public Function Click(controlName As String, Optional handler As Func(Of Form, Boolean) = Nothing) As List(Of String)
+        Return ClickRibbon(controlName, handler)
+    End Function
+
+    ''' <summary>Runs the action on this thread while a timer hands each dialog it opens to handler (True = dealt with
+    ''' it; it must close the dialog). Message boxes are recorded first and, unless handler deals with them, closed with
+    ''' their default button (OK, or Yes). Returns the message box texts. A dialog left open for 30 s is closed and fails the call.</summary>
+    Public Function Answer(action As Action, Optional handler As Func(Of Form, Boolean) = Nothing) As List(Of String)
+        Dim messages As New List(Of String)
+        Dim taken As New HashSet(Of Form)
+        Dim failure As Exception = Nothing
+        Dim clock = Stopwatch.StartNew()
+        Using timer As New System.Windows.Forms.Timer With {.Interval = 100}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.Modal).ToList()
+                        If clock.Elapsed.TotalSeconds > 30 Then
+                            If failure Is Nothing Then failure = New TimeoutException("Dialog not answered: " & form.Text)
+                            form.Close()
+                        ElseIf taken.Add(form) Then
+                            ' Handled from the message loop, not inside Tick, so a dialog it opens gets ticks too.
+                            form.BeginInvoke(New Action(
+                                Sub()
+                                    Try
+                                        Dim text = MessageText(form)
+                                        If text IsNot Nothing Then messages.Add(text)
+                                        If handler IsNot Nothing AndAlso handler(form) Then Return
+                                        If text Is Nothing Then
+                                            taken.Remove(form)
+                                        Else
+                                            form.AcceptButton.PerformClick()
+                                        End If
+                                    Catch ex As Exception
+                                        If failure Is Nothing Then failure = ex
+                                        form.Close()
+                                    End Try
+                                End Sub))
+                        End If
+                    Next
+                End Sub
+            timer.Start()
+            action()
+        End Using
+        If failure IsNot Nothing Then Throw New Exception("Dialog handling failed: " & failure.Message, failure)
+        Return messages
+    End Function
+
+    ''' <summary>The message of a MessageBox/MsgBox form, Nothing for any other form.</summary>
+    Public Function MessageText(form As Form) As String
+        Dim field = form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Return If(field Is Nothing, Nothing, CStr(field.GetValue(form)))
+    End Function
+
+    ''' <summary>Clicks the button of the form whose Name or Text is given; True when found.</summary>
+    Public Function Press(form As Form, nameOrText As String) As Boolean
+        Dim found = AllControls(form).FirstOrDefault(Function(c) c.Name = nameOrText OrElse c.Text = nameOrText)
+        If found Is Nothing Then Return False
+        CType(found, IButtonControl).PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>Answers an Open/Save file dialog or a folder dialog with path and presses its OK button; False for other forms.</summary>
+    Public Function ChooseFile(form As Form, path As String) As Boolean
+        Dim owner = form.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(form)
+        If TypeOf owner Is FolderBrowserDialog Then
+            CType(owner, FolderBrowserDialog).SelectedPath = path
+        ElseIf TypeOf owner Is FileDialog Then
+            CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), Control).Text = path
+        Else
+            Return False
+        End If
+        form.AcceptButton.PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>The form's controls at every depth, in order (e.g. to fill an InputBox's TextBox: OfType(Of TextBox)).</summary>
+    Public Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+End Module
