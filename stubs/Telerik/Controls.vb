@@ -29,6 +29,19 @@ Namespace Telerik.WinControls.UI
             End Get
         End Property
 
+        ''' <summary>
+        ''' Windows Forms on .NET lets a form close unless its active control fails validation. Mono validates every
+        ''' child, hidden ones too, and cancels the close if any fails, so the forms' Close and Cancel would not close.
+        ''' The close is decided again here by the .NET rule, before the form's own FormClosing handlers run.
+        ''' </summary>
+        Protected Overrides Sub OnFormClosing(e As FormClosingEventArgs)
+            If e.CloseReason = CloseReason.UserClosing Then
+                Dim box = TryCast(ActiveControl, RadTextBoxControl)
+                e.Cancel = box IsNot Nothing AndAlso AutoValidate <> AutoValidate.Disable AndAlso Not box.ValidateNow()
+            End If
+            MyBase.OnFormClosing(e)
+        End Sub
+
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
 
@@ -76,6 +89,15 @@ Namespace Telerik.WinControls.UI
         Implements ISupportInitialize
 
         Public Property ThemeName As String
+
+        ''' <summary>Raises Validating and, when it is not cancelled, Validated; False when cancelled.</summary>
+        Friend Function ValidateNow() As Boolean
+            Dim e As New CancelEventArgs()
+            OnValidating(e)
+            If e.Cancel Then Return False
+            OnValidated(EventArgs.Empty)
+            Return True
+        End Function
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
