@@ -46,6 +46,7 @@ Public Module TestHost
                     For Each form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.Modal).ToList()
                         If clock.Elapsed.TotalSeconds > 30 Then
                             If failure Is Nothing Then failure = New TimeoutException("Dialog not answered: " & form.Text)
+                            form.AutoValidate = AutoValidate.Disable
                             form.Close()
                         ElseIf taken.Add(form) Then
                             ' Handled from the message loop, not inside Tick, so a dialog it opens gets ticks too.
@@ -69,7 +70,14 @@ Public Module TestHost
                     Next
                 End Sub
             timer.Start()
-            action()
+            ' As on the host's UI thread: completions of background work come back through the message loop.
+            Dim context = Threading.SynchronizationContext.Current
+            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+            Try
+                action()
+            Finally
+                Threading.SynchronizationContext.SetSynchronizationContext(context)
+            End Try
         End Using
         If failure IsNot Nothing Then Throw New Exception("Dialog handling failed: " & failure.Message, failure)
         Return messages
@@ -81,9 +89,9 @@ Public Module TestHost
         Return If(field Is Nothing, Nothing, CStr(field.GetValue(form)))
     End Function
 
-    ''' <summary>Clicks the button of the form whose Name or Text is given; True when found.</summary>
+    ''' <summary>Clicks the visible button of the form whose Name or Text is given; True when found.</summary>
     Public Function Press(form As Form, nameOrText As String) As Boolean
-        Dim found = AllControls(form).FirstOrDefault(Function(c) c.Name = nameOrText OrElse c.Text = nameOrText)
+        Dim found = AllControls(form).FirstOrDefault(Function(c) c.Visible AndAlso (c.Name = nameOrText OrElse c.Text = nameOrText))
         If found Is Nothing Then Return False
         CType(found, IButtonControl).PerformClick()
         Return True

@@ -110,7 +110,6 @@ Public Class HostForm
     Private Sub Render(component As RibbonComponent)
         Dim shown = _shown(component)
         shown.Visible = component.Visible
-        If TypeOf component Is RibbonGroup Then shown.PerformLayout() : shown.Parent?.PerformLayout()
         If TypeOf component Is RibbonGroup Then Return
         Dim control = CType(component, RibbonControl)
         shown.Enabled = control.Enabled
@@ -148,7 +147,8 @@ Public Class HostForm
     End Sub
 
     Private Sub SaveBookAs()
-        Using dialog As New SaveFileDialog With {.Filter = "Excel workbooks (*.xlsx)|*.xlsx", .FileName = _app.ActiveWorkbook.Name}
+        Using dialog As New SaveFileDialog With {.Filter = "Excel workbooks (*.xlsx)|*.xlsx", .FileName = _app.ActiveWorkbook.Name,
+                                           .InitialDirectory = _app.ActiveWorkbook.Path}
             If dialog.ShowDialog(Me) = DialogResult.OK Then _app.ActiveWorkbook.SaveAs(dialog.FileName, Excel.XlFileFormat.xlOpenXMLWorkbook)
         End Using
     End Sub
@@ -178,7 +178,8 @@ Public Class HostForm
             If book IsNot Nothing Then
                 For Each ws As Excel.Worksheet In book.Worksheets
                     If ws.Visible <> Excel.XlSheetVisibility.xlSheetVisible Then Continue For
-                    Dim sheetTab As New RadioButton With {.Appearance = Appearance.Button, .AutoSize = True, .Text = ws.Name, .Checked = ws Is sheet}
+                    Dim sheetTab As New RadioButton With {.Appearance = Appearance.Button, .AutoSize = True, .Text = ws.Name, .Checked = ws Is sheet,
+                        .BackColor = If(ws Is sheet, Color.White, SystemColors.Control)}
                     Dim target = ws
                     AddHandler sheetTab.Click, Sub() Act(AddressOf target.Activate)
                     _sheets.Controls.Add(sheetTab)
@@ -241,7 +242,6 @@ Public Class HostForm
         Dim address = ColumnName(cells.Min(Function(c) c.ColumnIndex) + 1) & (cells.Min(Function(c) c.RowIndex) + 1) & ":" &
                       ColumnName(cells.Max(Function(c) c.ColumnIndex) + 1) & (cells.Max(Function(c) c.RowIndex) + 1)
         _app.Selection = _app.ActiveSheet.Range(address)
-        Console.WriteLine("DEBUG selection " & _app.Selection.Address & " on " & _app.ActiveSheet.Name)
     End Sub
 
     Private Shared Function ColumnName(column As Integer) As String
