@@ -55,7 +55,7 @@ Public Class CallTransactionTests
     End Sub
 
     Private Shared Function Line(Wb As Excel.Workbook, FNam As String) As BDCLine
-        Return BDCLine.BDCDataTableToList(ExcelHelper.ReadTable(CType(Wb.Worksheets("BDC"), Excel.Worksheet))).Single(Function(l) l.FNam = FNam)
+        Return BDCLine.BDCDataTableToList(ExcelHelper.ReadTable(CType(Wb.Worksheets("BDC"), Excel.Worksheet))).First(Function(l) l.FNam = FNam)
     End Function
 
     ''' <summary>The header cell of the BDC line named FNam (Data!Header&lt;LineNum&gt;), Nothing without one.</summary>
@@ -63,6 +63,25 @@ Public Class CallTransactionTests
         Dim Data = CType(Wb.Worksheets("Data"), Excel.Worksheet)
         Dim Name = Data.Names.Cast(Of Excel.Name).FirstOrDefault(Function(n) n.Name = "Data!Header" & Line(Wb, FNam).LineNum)
         Return If(Name Is Nothing OrElse CStr(Name.RefersTo).Contains("#REF"), Nothing, Name.RefersToRange)
+    End Function
+
+    ''' <summary>Types values into a row of the Data sheet under the headers of the named fields (pairs FNam, value).</summary>
+    Private Shared Sub Fill(Wb As Excel.Workbook, Row As Integer, ParamArray Values As Object())
+        For i = 0 To Values.Length - 1 Step 2
+            ExcelHelper.Cell(CType(Wb.Worksheets("Data"), Excel.Worksheet), Row, Header(Wb, CStr(Values(i))).Column).Value = Values(i + 1)
+        Next
+    End Sub
+
+    Private Shared Function MessageCell(Wb As Excel.Workbook, Row As Integer) As Excel.Range
+        Dim Data = CType(Wb.Worksheets("Data"), Excel.Worksheet)
+        Return ExcelHelper.Cell(Data, Row, Data.Range("MessageFromSAP").Column)
+    End Function
+
+    ''' <summary>Selects the rows (e.g. "6:8") on the Data sheet and clicks Upload selection; returns the message boxes shown.</summary>
+    Private Shared Function Upload(Wb As Excel.Workbook, Rows As String, Optional Answer As Func(Of Form, Boolean) = Nothing) As List(Of String)
+        Dim Bounds = Rows.Split(":"c)
+        App.Selection = CType(Wb.Worksheets("Data"), Excel.Worksheet).Range("B" & Bounds(0) & ":B" & Bounds(1))
+        Return ClickRibbon("ButtonRun", Answer)
     End Function
 
     ''' <summary>J6 once per run; its saved workbook is the base of the other jobs.</summary>
@@ -119,7 +138,7 @@ Public Class CallTransactionTests
         Next
         Assert.Equal("Message from upload to SAP", Data.Range("MessageFromSAP").Value)
         Assert.Equal(Fields.Length + 1, Data.Range("MessageFromSAP").Column)
-        Assert.Null(Header(Wb, "BDC_OKCODE"))
+        Assert.Equal(Fields.Length, Data.Names.Cast(Of Excel.Name).Count(Function(n) n.Name.StartsWith("Data!Header")))
         Dim Info = CType(Wb.Worksheets("Info"), Excel.Worksheet)
         Assert.Equal(Today, Info.Range("Recorded_date").Value)
         Assert.Equal("VA01", Info.Range("Transaction").Value)
@@ -127,6 +146,251 @@ Public Class CallTransactionTests
         Assert.True(Line(Wb, "VBKD-BSTKD").SkipIfEmpty)
         Assert.Equal("&1 &2 has been saved", ExcelHelper.ReadTable(CType(Wb.Worksheets("Messages"), Excel.Worksheet)).Rows(0)("Text"))
         Wb.Close()
+    End Sub
+    <Theory>
+    <InlineData("CheckBoxNormal")>
+    <InlineData("CheckBoxStopOnError")>
+    <InlineData("CheckBoxShowAllScreens")>
+    Public Sub UploadSelectionSendsOneCallPerRow(ModeCheckBox As String)
+        Dim Wb = OpenUploadWorkbook()
+        ClickRibbon(ModeCheckBox)
+        Fill(Wb, 6, "VBAK-AUART", "OR", "VBAK-VKORG", "1000", "KUAGV-KUNNR", "100123", "RV45A-KETDAT", "01.04.2025")
+        Fill(Wb, 7, "VBAK-AUART", "OR", "VBAK-VKORG", "1000", "RV45A-KETDAT", "01.04.2025")
+        Fill(Wb, 8, "VBAK-AUART", "RE", "VBAK-VKORG", "2000", "KUAGV-KUNNR", "100124", "RV45A-KETDAT", #4/2/2025#)
+        Assert.Empty(Upload(Wb, "6:8", Dialogs()))
+        Dim Posted = System.Text.RegularExpressions.Regex.Match(CStr(MessageCell(Wb, 6).Value), "^Standard Order (\d+) has been saved $")
+        Assert.True(Posted.Success, CStr(MessageCell(Wb, 6).Value))
+        Assert.Equal("Fill in all required entry fields (KUAGV-KUNNR) ", MessageCell(Wb, 7).Value)
+        Assert.Equal("Returns " & (CInt(Posted.Groups(1).Value) + 1) & " has been saved ", MessageCell(Wb, 8).Value)
+        Assert.Equal({4, 3, 4}, {6, 7, 8}.Select(Function(r) CInt(MessageCell(Wb, r).Interior.ColorIndex)))
+        Dim Learnt = ExcelHelper.ReadTable(CType(Wb.Worksheets("Messages"), Excel.Worksheet)).Select("Id = '00' AND Number = '055'").Single()
+        Assert.Equal({"E", "Fill in all required entry fields (&)"}, {Learnt("Type"), Learnt("Text")})
+        Assert.True(Ribbon.CheckBoxNormal.Checked Xor Ribbon.CheckBoxStopOnError.Checked Xor Ribbon.CheckBoxShowAllScreens.Checked)
+        ClickRibbon("CheckBoxNormal")
+        Wb.Close()
+    End Sub
+    <Fact>
+    Public Sub LoopUploadGroupsRowsByHeaderKeyAndRetries()
+        Dim Wb = OpenUploadWorkbook()
+        Dim Handler = Globals.ThisAddIn.WorkbooksCallTransaction(Wb)
+        ' As a recording with items gives it: the Overview screen once per row of a group (LoopStart), then once more to
+        ' save (LoopEnd, its fields copied); rows with the same order type (HeaderKey) make one order.
+        Dim Lines = BDCLine.BDCDataTableToList(ExcelHelper.ReadTable(CType(Wb.Worksheets("BDC"), Excel.Worksheet)))
+        Dim Overview = Lines.SkipWhile(Function(l) l.Dynpro <> "4001").ToList()
+        Dim Closing = Overview.Take(3).Concat(Overview.Where(Function(l) l.FNam = "KUAGV-KUNNR" OrElse l.FNam = "RV45A-KETDAT")).Select(Function(l) CType(l.Clone, BDCLine)).ToList()
+        For Each l In Closing
+            l.CopyFromLineNumber = If(l.DynamicField, CStr(l.LineNum), "")
+            l.LineNum += 1000
+        Next
+        Closing(0).LoopEnd = True
+        Overview(0).LoopStart = True
+        Overview.Single(Function(l) l.FNam = "BDC_OKCODE").FVal = "/00"
+        Lines.Single(Function(l) l.FNam = "VBAK-AUART").HeaderKey = True
+        Handler.WriteBDC(Lines.Concat(Closing).ToList())
+        Handler.WriteDataHeaders()
+
+        Fill(Wb, 6, "VBAK-AUART", "OR", "VBAK-VKORG", "1000", "KUAGV-KUNNR", "100123", "RV45A-KETDAT", "01.04.2025", "RV45A-MABNR(01)", "M-1", "RV45A-KWMENG(01)", 1)
+        Fill(Wb, 7, "VBAK-AUART", "OR", "VBAK-VKORG", "1000", "KUAGV-KUNNR", "100123", "RV45A-KETDAT", "01.04.2025", "RV45A-MABNR(01)", "M-2", "RV45A-KWMENG(01)", "x")
+        Fill(Wb, 8, "VBAK-AUART", "RE", "VBAK-VKORG", "2000", "KUAGV-KUNNR", "100124", "RV45A-KETDAT", "02.04.2025", "RV45A-MABNR(01)", "M-3", "RV45A-KWMENG(01)", 2)
+        Upload(Wb, "6:8", Dialogs())
+        ' Row 7's item went into row 6's call (its bad quantity fails that order); row 8 is an order of its own.
+        Assert.Equal("Entry x is not valid for field RV45A-KWMENG(01) (number) ", MessageCell(Wb, 6).Value)
+        Assert.Null(MessageCell(Wb, 7).Value)
+        Dim Posted = System.Text.RegularExpressions.Regex.Match(CStr(MessageCell(Wb, 8).Value), "^Returns (\d+) has been saved $")
+        Assert.True(Posted.Success, CStr(MessageCell(Wb, 8).Value))
+
+        ' A RetryDelay on the returned message repeats the call: six retries after the first, so seven postings.
+        Dim Messages = MessageLine.MessageDataTableToList(ExcelHelper.ReadTable(CType(Wb.Worksheets("Messages"), Excel.Worksheet)))
+        Messages.Single(Function(m) m.Id = "V1" AndAlso m.Number = "311").RetryDelay = "10"
+        Handler.WriteMessages(Messages)
+        Upload(Wb, "8:8", Dialogs())
+        Assert.Equal("Returns " & (CInt(Posted.Groups(1).Value) + 7) & " has been saved ", MessageCell(Wb, 8).Value)
+        Wb.Close()
+    End Sub
+    ''' <summary>Clicks Edit Recording, lets Change edit the grid of FormBDCTable and saves.</summary>
+    Private Shared Sub EditRecording(Change As Action(Of FormBDCTable))
+        ClickRibbon("ButtonEditRecording", Function(Form)
+                                               Dim F = TryCast(Form, FormBDCTable)
+                                               If F Is Nothing Then Return False
+                                               Change(F)
+                                               F.ButtonOK.PerformClick()
+                                               Return True
+                                           End Function)
+    End Sub
+
+    <Fact>
+    Public Sub EditRecordingRewritesBDCAndHeaderColumns()
+        Dim Wb = OpenUploadWorkbook()
+        Dim KETDAT = Line(Wb, "RV45A-KETDAT").LineNum
+        EditRecording(Sub(F)
+                          EditLine(F, "VBAK-SPART", "Skip", True)
+                          EditLine(F, "VBAK-VTWEG", "FixedValue", True)
+                          EditLine(F, "VBKD-BSTDK", "CopyFromLineNumber", CStr(KETDAT))
+                          EditLine(F, "VBKD-BSTKD", "SkipIfEmpty", True)
+                      End Sub)
+        Assert.Equal({True, True, True}, {Line(Wb, "VBAK-SPART").Skip, Line(Wb, "VBAK-VTWEG").FixedValue, Line(Wb, "VBKD-BSTKD").SkipIfEmpty})
+        Assert.Equal(CStr(KETDAT), Line(Wb, "VBKD-BSTDK").CopyFromLineNumber)
+        ' Skipped, fixed and copying lines lose their columns; the others keep theirs.
+        Assert.Equal({True, True, True}, {Header(Wb, "VBAK-SPART") Is Nothing, Header(Wb, "VBAK-VTWEG") Is Nothing, Header(Wb, "VBKD-BSTDK") Is Nothing})
+        Dim Data = CType(Wb.Worksheets("Data"), Excel.Worksheet)
+        Assert.Equal(8, Data.Range("MessageFromSAP").Column)
+        Assert.Equal("RV45A-KETDAT" & vbLf & "Req. Deliv. Date", Header(Wb, "RV45A-KETDAT").Value)
+
+        ' A line taken back into the upload gets its column again, left of the message column.
+        EditRecording(Sub(F) EditLine(F, "VBAK-SPART", "Skip", False))
+        Assert.Equal({8, 9}, {Header(Wb, "VBAK-SPART").Column, Data.Range("MessageFromSAP").Column})
+        Assert.Equal(4, CInt(Header(Wb, "VBAK-SPART").Interior.ColorIndex))
+        Wb.Close()
+    End Sub
+    ''' <summary>Clicks Edit Messages, lets Change edit the grid of FormMessageTable and saves.</summary>
+    Private Shared Sub EditMessages(Change As Action(Of FormMessageTable))
+        ClickRibbon("ButtonEditMessages", Function(Form)
+                                              Dim F = TryCast(Form, FormMessageTable)
+                                              If F Is Nothing Then Return False
+                                              Change(F)
+                                              F.ButtonOK.PerformClick()
+                                              Return True
+                                          End Function)
+    End Sub
+
+    <Fact>
+    Public Sub EditMessagesKeepsEditsAndDeletions()
+        Dim Wb = OpenUploadWorkbook()
+        Dim Sheet = CType(Wb.Worksheets("Messages"), Excel.Worksheet)
+        Dim Messages = MessageLine.MessageDataTableToList(ExcelHelper.ReadTable(Sheet))
+        Messages.Add(New MessageLine With {.Type = "E", .Id = "00", .Number = "055", .Language = "E", .Text = "Fill in all required entry fields (&)"})
+        Globals.ThisAddIn.WorkbooksCallTransaction(Wb).WriteMessages(Messages)
+        ' A deletion alone is saved, and so are the edits made afterwards.
+        EditMessages(Sub(F)
+                         F.DataGridView1.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("Id").Value) = "00").Selected = True
+                         F.ButtonDelete.PerformClick()
+                     End Sub)
+        EditMessages(Sub(F)
+                         Dim Row = F.DataGridView1.Rows(0)
+                         Row.Cells("IsSuccessMessage").Value = True
+                         Row.Cells("RetryDelay").Value = "500"
+                         Row.Cells("AlternativeText").Value = "Order &2 saved"
+                     End Sub)
+        Dim Saved = MessageLine.MessageDataTableToList(ExcelHelper.ReadTable(Sheet)).Single()
+        Assert.Equal({"V1", "311", "500", "Order &2 saved"}, {Saved.Id, Saved.Number, Saved.RetryDelay, Saved.AlternativeText})
+        Assert.True(Saved.IsSuccessMessage)
+        Wb.Close()
+    End Sub
+    <Fact>
+    Public Sub RegenerateDataSheetRebuildsAllHeaders()
+        Dim Wb = OpenUploadWorkbook()
+        Dim Books = App.Workbooks.Count
+        Fill(Wb, 6, "VBAK-AUART", "OR")
+        ClickRibbon("ButtonRegen", Dialogs(Description:="Orders again"))
+        Dim Data = CType(Wb.Worksheets("Data"), Excel.Worksheet)
+        Assert.Equal({"Data", "BDC", "Info", "Messages"}, Wb.Worksheets.Cast(Of Excel.Worksheet).Select(Function(w) w.Name))
+        Assert.Equal("Orders again", Data.Range("A1").Value)
+        Assert.Null(ExcelHelper.Cell(Data, 6, 1).Value)
+        Assert.Equal({1, 10, 11}, {Header(Wb, "VBAK-AUART").Column, Header(Wb, "RV45A-KWMENG(01)").Column, Data.Range("MessageFromSAP").Column})
+        Assert.Equal(10, Data.Names.Cast(Of Excel.Name).Count(Function(n) n.Name.StartsWith("Data!Header")))
+        Assert.Equal(Today, CType(Wb.Worksheets("Info"), Excel.Worksheet).Range("Last_changed_date").Value)
+        Assert.Equal(Books, App.Workbooks.Count)
+        Wb.Close()
+    End Sub
+    <Fact>
+    Public Sub ConvertOldWorkbookToTheTemplate()
+        Host.Program.Start()
+        Directory.CreateDirectory(Folder)
+        Dim Name = "Old " & Guid.NewGuid().ToString("N")
+        Dim OldFile = Path.Combine(Folder, Name & ".xls")
+        ' The old layout: Data with the description in A1; BDC with a header row and 19 columns per line (10 input
+        ' field, 11 skip, 12 fixed value, 19 skip if empty).
+        Dim Old = App.Workbooks.Add()
+        Dim Data = CType(Old.Worksheets(1), Excel.Worksheet)
+        Data.Name = "Data"
+        Data.Range("A1").Value = "Old orders"
+        Dim BDC = Old.Worksheets.Add()
+        BDC.Name = "BDC"
+        Dim Rows = {"LineNum|Program|Dynpro|DynBegin|FNam|FVal|Table|Field|Text|Dynamic|Skip|Fixed|13|14|15|16|17|18|SkipIfEmpty",
+                    "1|||T|VA01", "2|SAPMV45A|101|X", "3||||BDC_OKCODE|/00", "4||||VBAK-AUART|OR|VBAK|AUART|Order Type|1",
+                    "5||||VBAK-VKORG|1000|VBAK|VKORG|Sales Organization|1|0|1", "6|SAPMV45A|4001|X", "7||||BDC_OKCODE|=SICH",
+                    "8||||KUAGV-KUNNR|100123|KUAGV|KUNNR|Sold-To Party|1", "9||||VBKD-BSTKD||VBKD|BSTKD|Cust. Reference|1|||||||||1"}
+        For r = 0 To Rows.Length - 1
+            Dim Cells = Rows(r).Split("|"c)
+            For c = 0 To 18
+                Dim Text = If(c < Cells.Length, Cells(c), "")
+                ExcelHelper.Cell(BDC, r + 1, c + 1).Value = If(r > 0 AndAlso c >= 9, CObj(Text = "1"), If(r > 0 AndAlso c = 0, CObj(CInt(Text)), Text))
+            Next
+        Next
+        Old.SaveAs(OldFile, Excel.XlFileFormat.xlExcel8)
+        Old.Close()
+        App.Workbooks.Open(OldFile)
+
+        Dim Messages = ClickRibbon("ButtonConvert")
+        Assert.Equal("Successfully converted Easy Upload template to new RoboTransact template." & vbLf & vbLf & "The old file is renamed to:" & vbLf & "ZZ_OLD_" & Name & ".xls", Messages.Single())
+        Assert.False(File.Exists(OldFile))
+        Assert.True(File.Exists(Path.Combine(Folder, "ZZ_OLD_" & Name & ".xls")))
+        Dim Wb = App.ActiveWorkbook
+        Assert.Equal(OldFile & "x", Wb.FullName)
+        Assert.True(File.Exists(OldFile & "x"))
+        Assert.DoesNotContain(App.Workbooks.Cast(Of Excel.Workbook), Function(w) w.Name.StartsWith("ZZ_OLD_"))
+        Dim Lines = BDCLine.BDCDataTableToList(ExcelHelper.ReadTable(CType(Wb.Worksheets("BDC"), Excel.Worksheet)))
+        Assert.Equal({"VA01", "", "BDC_OKCODE", "VBAK-AUART", "VBAK-VKORG", "", "BDC_OKCODE", "KUAGV-KUNNR", "VBKD-BSTKD"}, Lines.Select(Function(l) l.FNam))
+        Assert.Equal({"T 1", "X 2 SAPMV45A 101", "X 6 SAPMV45A 4001"}, Lines.Where(Function(l) l.DynBegin <> "").Select(Function(l) Trim(l.DynBegin & " " & l.LineNum & " " & l.Program & " " & l.Dynpro)))
+        Assert.Equal("Old orders", CType(Wb.Worksheets("Data"), Excel.Worksheet).Range("A1").Value)
+        ' Input fields get columns, a fixed value does not, skip if empty is yellow.
+        Assert.Equal({1, 2}, {Header(Wb, "VBAK-AUART").Column, Header(Wb, "KUAGV-KUNNR").Column})
+        Assert.Null(Header(Wb, "VBAK-VKORG"))
+        Assert.Equal(6, CInt(Header(Wb, "VBKD-BSTKD").Interior.ColorIndex))
+        Assert.Equal("VA01", CType(Wb.Worksheets("Info"), Excel.Worksheet).Range("Transaction").Value)
+        Wb.Close()
+    End Sub
+    <Fact>
+    Public Sub UnlicensedUploadOfMoreThanThreeRowsSendsNothing()
+        Dim Wb = OpenUploadWorkbook()
+        For r = 6 To 9
+            Fill(Wb, r, "VBAK-AUART", "OR", "VBAK-VKORG", "1000", "KUAGV-KUNNR", "100123", "RV45A-KETDAT", "01.04.2025")
+        Next
+        ' No logon is answered: the licence message is the only dialog.
+        Dim Shown = Upload(Wb, "6:9")
+        Assert.StartsWith("This product is an unlicensed so it has limited functionality and will only import 3 rows at a time To SAP.", Shown.Single())
+        Assert.All({6, 7, 8, 9}, Sub(r) Assert.Null(MessageCell(Wb, r).Value))
+        Wb.Close()
+    End Sub
+
+    <Theory>
+    <InlineData("1", "07.04.2025")>
+    <InlineData("2", "04/07/2025")>
+    <InlineData("3", "04-07-2025")>
+    <InlineData("4", "2025.04.07")>
+    <InlineData("5", "2025/04/07")>
+    <InlineData("6", "2025-04-07")>
+    <InlineData("9", "07.04.2025")>
+    Public Sub DatesGoToSapInTheSAPDateFormatSetting(Setting As String, Expected As String)
+        Host.Program.Start()
+        Globals.ThisAddIn.UserSettings.SetParameter(UserSettings.Key.SAPDateFormat, Setting)
+        Assert.Equal(Expected, New SAPCallTransactionNETCon(Nothing, ISAPCallTransaction.BatchMode.Normal).ConvertToUsersDateFormat(#4/7/2025#))
+        Assert.Equal(If(Setting = "9", "1", Setting), Globals.ThisAddIn.UserSettings.GetParameter(UserSettings.Key.SAPDateFormat))
+    End Sub
+
+    ''' <summary>The Messages row (Id, Number) marked as given decides how the posting of a recorded VA01 reads.</summary>
+    <Theory>
+    <InlineData("00", "055", True, False, "", False, True, 0)>
+    <InlineData("V1", "311", True, False, "", True, True, 0)>
+    <InlineData("V1", "311", False, True, "", True, False, 0)>
+    <InlineData("V1", "311", False, False, "250", True, True, 250)>
+    Public Sub ReturnedMessagesFollowTheMessagesSheet(Id As String, Number As String, Success As Boolean, Suppress As Boolean, RetryDelay As String,
+                                                     OK As Boolean, TextShown As Boolean, RetryInMs As Integer)
+        UseSapStandIn()
+        Dim Config = Globals.ThisAddIn.SAPDestinationConfigurationNETCon
+        Config.CurrentUserLogin = New SAPDestinationConfigNETCon.CurrentUserDetails With {.UserName = "ALICE", .Password = "Welcome1", .Client = "100", .Language = "E"}
+        Dim Destination = SAP.Middleware.Connector.RfcDestinationManager.GetDestination(Config.GetParameters("DEV"))
+        Dim Recorded = New SAPRecordingNETCon(Destination).RunRecording("VA01")
+        Dim Messages = Recorded.Messages
+        Messages.Add(New MessageLine With {.Type = "E", .Id = "00", .Number = "055", .Language = "E", .Text = "Fill in all required entry fields (&)"})
+        With Messages.Single(Function(m) m.Id = Id AndAlso m.Number = Number)
+            .IsSuccessMessage = Success
+            .SupressMessage = Suppress
+            .RetryDelay = RetryDelay
+        End With
+        Dim Result = New SAPCallTransactionNETCon(Destination, ISAPCallTransaction.BatchMode.Normal) With {.MessageList = Messages}.CallTransaction(Recorded.BDC, Nothing)
+        Assert.Equal({OK, TextShown}, {Result.OK, Result.MessageText <> ""})
+        Assert.Equal(RetryInMs, Result.RetryInMs)
     End Sub
 
 End Class

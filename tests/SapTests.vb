@@ -2,8 +2,8 @@ Imports System.Text.RegularExpressions
 Imports ExcelAddIn1
 Imports SAP.Middleware.Connector
 
-' The SAP side of J5 (logon), J6 (recording), J7 (upload by call transaction) and J13 (RFC steps), through the
-' add-in's own classes against the SAP stand-in and its SapSystem.xml.
+' J5 (logging on to SAP) and the SAP side of J6 (recording), J7 (upload by call transaction) and J13 (RFC steps),
+' through the add-in's own classes against the SAP stand-in and its SapSystem.xml.
 Public Class SapTests
 
     Private Shared Function Parameters(User As String, Password As String, Optional Client As String = "100") As RfcConfigParameters
@@ -36,6 +36,44 @@ Public Class SapTests
         Assert.Equal("Name or password is incorrect (repeat logon)", Wrong.Message)
         Wrong = Assert.ThrowsAny(Of Exception)(Sub() RfcDestinationManager.GetDestination(Parameters("alice", "Welcome1", "300")).Ping())
         Assert.Equal("Client 300 is not available in this system", Wrong.Message)
+    End Sub
+
+    <Fact>
+    Public Sub LoginFormStaysOpenOnWrongPasswordAndClosesAfterPing()
+        Host.Program.Start()
+        Dim Saved = Globals.ThisAddIn.SAPDestinationConfigurationNETCon
+        ' A configuration of its own, so the add-in's connections file is not touched.
+        Dim File = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        Globals.ThisAddIn.SAPDestinationConfigurationNETCon = New SAPDestinationConfigNETCon(File)
+        Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections.Add("DEV", New Connection With {
+            .Name = "DEV", .Host = "sapdev", .SystemNumber = "00", .UseAsDefault = True, .UserName = "ALICE", .Client = "100", .Language = "EN"})
+        Try
+            Dim Login As New LoginFormNETCon
+            Dim Tries = 0
+            Dim Shown = TestHost.Answer(Sub() Login.ShowDialog(),
+                Function(f)
+                    If f Is Login AndAlso Login.Visible Then
+                        Tries += 1
+                        Login.TextBoxPassword.Text = If(Tries = 1, "wrong", "Welcome1")
+                        Login.OK.PerformClick()
+                    End If
+                    Return False
+                End Function)
+            Assert.Equal({"Name or password is incorrect (repeat logon)"}, Shown)
+            Assert.Equal(2, Tries)
+            Assert.False(Login.LoginAborted)
+            Assert.Equal("DEV", Login.DestinationName)
+            Dim Cancelled As New LoginFormNETCon
+            TestHost.Answer(Sub() Cancelled.ShowDialog(),
+                Function(f)
+                    If f Is Cancelled Then Cancelled.Cancel.PerformClick()
+                    Return f Is Cancelled
+                End Function)
+            Assert.True(Cancelled.LoginAborted)
+        Finally
+            Globals.ThisAddIn.SAPDestinationConfigurationNETCon = Saved
+            IO.File.Delete(File)
+        End Try
     End Sub
 
     <Fact>

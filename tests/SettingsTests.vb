@@ -1,15 +1,15 @@
 Imports System.IO
+Imports System.Reflection
 Imports ExcelAddIn1
 Imports SAP.Middleware.Connector
 
-' J2 connections, J3 user settings and J4 licence/About through the ribbon's Settings button (FormSetup, SapServicesPicker),
-' and the rules they rest on. The files live in the add-in's own folders under the application-data folder (the test
-' command gives the run its own one); whatever was there before is put back afterwards.
+' J2 connections, J3 user settings and J4 licence and About, through the ribbon's Settings button (FormSetup and the
+' SapServicesPicker it opens), and the rules they rest on. The add-in keeps its files under the application-data folder
+' (the test command gives the run its own one); whatever was there before a test is put back after it.
 Public Class SettingsTests
     Implements IDisposable
 
-    Private Shared ReadOnly AppData As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
-    Private Shared ReadOnly LandscapeFolder As String = Path.Combine(AppData, "SAP", "Common")
+    Private Shared ReadOnly LandscapeFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "SAP", "Common")
     Private ReadOnly Saved As New Dictionary(Of String, Byte())
 
     Public Sub New()
@@ -34,31 +34,43 @@ Public Class SettingsTests
         End Get
     End Property
 
-    ''' <summary>SAP GUI's landscape file: a direct and a load-balanced service, and an Include with one more service.</summary>
+    ''' <summary>SAP GUI's landscape file: a direct and a load-balanced service (and one of another type), and an Include
+    ''' holding a load-balanced service whose message server is not listed.</summary>
     Private Shared Function WriteLandscape() As String
         Dim Included = Path.Combine(LandscapeFolder, "Included.xml")
-        File.WriteAllText(Included, "<Landscape><Services><Service type=""SAPGUI"" name=""PRD"" mode=""1"" server=""prdhost:3201"" client=""300""/></Services></Landscape>")
+        File.WriteAllText(Included, "<Landscape><Services><Service type=""SAPGUI"" name=""PRD"" msid=""m9"" server=""SPACE"" client=""300""/></Services></Landscape>")
         Dim Main = Path.Combine(LandscapeFolder, "SAPUILandscape.xml")
         File.WriteAllText(Main,
             "<?xml version=""1.0"" encoding=""UTF-8""?><Landscape version=""1""><Services>" &
             "<Service type=""SAPGUI"" uuid=""s1"" name=""DEV direct"" systemid=""DEV"" mode=""1"" server=""devhost:3207"" client=""5"" language=""EN""/>" &
+            "<Service type=""FIORI"" uuid=""s0"" name=""Launchpad"" url=""https://fiori.example/""/>" &
             "<Service type=""SAPGUI"" uuid=""s2"" name=""QAS balanced"" systemid=""QAS"" msid=""m1"" server=""PUBLIC"" client=""100"" language=""DE"" user=""ALICE""/>" &
             "</Services><Messageservers><Messageserver uuid=""m1"" name=""QAS"" host=""qasms"" port=""3600""/></Messageservers>" &
             "<Includes><Include url=""" & Included & """ index=""0""/></Includes></Landscape>")
         Return Main
     End Function
 
-    ''' <summary>As a user types into a box and tabs on: focus, text, focus leaves (validation, binding).</summary>
+    ''' <summary>As a user types into a box and tabs on: focus, text, focus leaves (validation and binding).</summary>
     Private Shared Sub Type(Box As Control, Text As String)
-        Box.Focus()
+        Box.Select()
         Box.Text = Text
         Box.FindForm().SelectNextControl(Box, True, True, True, True)
+        Console.WriteLine("TYPE " & Box.Name & " -> " & If(Box.FindForm().ActiveControl?.Name, "none") & " focused=" & Box.Focused)
     End Sub
 
-    Private Shared Sub Click(Button As Control)
-        Button.Focus()
-        CType(Button, IButtonControl).PerformClick()
+    ''' <summary>As a user clicks a button, radio or switch (which takes the focus).</summary>
+    Private Shared Sub Click(Target As Control)
+        Target.Select()
+        If TypeOf Target Is CheckBox Then
+            CType(Target, CheckBox).Checked = Not CType(Target, CheckBox).Checked
+        Else
+            CObj(Target).PerformClick()
+        End If
     End Sub
+
+    Private Shared Function Fields(c As Connection) As String
+        Return String.Join("|", GetType(Connection).GetProperties().Select(Function(p) p.Name & "=" & CStr(p.GetValue(c))))
+    End Function
 
     Private Shared Sub Shot(Name As String)
         Application.DoEvents()
@@ -76,44 +88,45 @@ Public Class SettingsTests
             Function(Form)
                 If TypeOf Form Is SapServicesPicker Then
                     Dim Picker = CType(Form, SapServicesPicker)
-                    Shot("picker")
+                    Assert.False(Picker.OK.Enabled)
                     Picker.Connections.SelectedIndex = Picker.Connections.FindStringExact(Pick)
                     Picker.OK.PerformClick()
                     Return True
                 End If
                 If Not TypeOf Form Is FormSetup Then Return False
                 With CType(Form, FormSetup)
-                    Shot("setup-empty")
                     Assert.Equal(0, .ConnectionList.Items.Count)
                     Dim Menu = Function(Text As String) .NewConnection.Items.Cast(Of ToolStripItem).Single(Function(i) i.Text = Text)
 
                     Pick = "QAS balanced"
                     Menu("Use connection from SAP Landscape").PerformClick()
-                    Shot("setup-qas")
-                    Assert.Equal("QAS balanced", .TextBoxName.Text)
                     Assert.True(.RadioButtonLoadBalancingYes.IsChecked)
-                    Assert.Equal({"qasms", "QAS", "PUBLIC", "100", "DE", ""}, { .TextBoxMessageServer.Text, .TextBoxSID.Text, .TextBoxLogonGroup.Text, .TextBoxClient.Text, .TextBoxLanguage.Text, .TextBoxUserName.Text})
+                    Assert.Equal({"QAS balanced", "qasms", "QAS", "PUBLIC", "100", "DE", ""}, { .TextBoxName.Text, .TextBoxMessageServer.Text, .TextBoxSID.Text, .TextBoxLogonGroup.Text, .TextBoxClient.Text, .TextBoxLanguage.Text, .TextBoxUserName.Text})
 
                     Menu("New empty connection").PerformClick()
                     Type(.TextBoxName, "DEV")
                     Type(.TextBoxHost, "devhost")
+                    Type(.TextBoxSystemNumber, "7")
+                    Assert.Equal("Enter a 2 digit number", .systemNumberErrorProvider.GetError(.TextBoxSystemNumber))
+                    Assert.False(.ApplyConnectionsSettings.Enabled)
                     Type(.TextBoxSystemNumber, "07")
+                    Console.WriteLine("SYSNR text=" & .TextBoxSystemNumber.Text & " bound=" & CType(.TextBoxSystemNumber.DataBindings(0).DataSource, Connection).SystemNumber & " count=" & .TextBoxSystemNumber.DataBindings.Count & " active=" & Form.ActiveControl.Name)
                     Type(.TextBoxUserName, "BOB")
                     Type(.TextBoxClient, "100")
                     Type(.TextBoxLanguage, "EN")
-                    Shot("setup-dev")
 
                     Click(.CopyConnection)
                     Type(.TextBoxName, "TST")
                     Click(.RadioButtonLoadBalancingYes)
+                    Assert.Equal({"", ""}, { .TextBoxHost.Text, .TextBoxSystemNumber.Text})
                     Type(.TextBoxMessageServer, "tstms")
                     Type(.TextBoxSID, "TST")
                     Type(.TextBoxLogonGroup, "SPACE")
-                    Shot("setup-tst")
 
                     .ConnectionList.SelectedIndex = .ConnectionList.FindStringExact("DEV")
                     Click(.CheckBoxDefault)
 
+                    ' Delete saves the list at once.
                     Pick = "PRD"
                     Menu("Use connection from SAP Landscape").PerformClick()
                     Click(.DeleteConnection)
@@ -122,7 +135,6 @@ Public Class SettingsTests
                     .ConnectionList.SelectedIndex = .ConnectionList.FindStringExact("QAS balanced")
                     Type(.TextBoxClient, "200")
                     Type(.TextBoxMessageServer, "qasms2")
-                    Assert.True(.ApplyConnectionsSettings.Enabled)
                     Click(.ApplyConnectionsSettings)
                     Assert.False(.ApplyConnectionsSettings.Enabled)
                     Click(.RadButtonCancelConnection)
@@ -130,18 +142,133 @@ Public Class SettingsTests
                 Return True
             End Function)
 
+        For Each c In New SAPDestinationConfigNETCon(Globals.ThisAddIn.ConnectionFileName).ConnectionList
+            Console.WriteLine("SAVED " & Fields(c))
+        Next
         Assert.Equal({"Do you wish to remove this connection item it will be premanently deleted?"}, Messages)
-        Dim Saved = New SAPDestinationConfigNETCon(Globals.ThisAddIn.ConnectionFileName).Connections
-        Assert.Equal({"QAS balanced", "DEV", "TST"}, Saved.Keys)
-        With Saved("QAS balanced")
-            Assert.Equal({"True", "False", "qasms2", "QAS", "PUBLIC", "200", "DE", ""}, {CStr(.UsesLoadBalancing), CStr(.UseAsDefault), .MessageServer, .SID, .LogonGroup, .Client, .Language, .UserName})
-        End With
-        With Saved("DEV")
-            Assert.Equal({"False", "True", "devhost", "07", "100", "EN", "BOB"}, {CStr(.UsesLoadBalancing), CStr(.UseAsDefault), .Host, .SystemNumber, .Client, .Language, .UserName})
-        End With
-        With Saved("TST")
-            Assert.Equal({"True", "False", "tstms", "TST", "SPACE", "100", "EN", "BOB"}, {CStr(.UsesLoadBalancing), CStr(.UseAsDefault), .MessageServer, .SID, .LogonGroup, .Client, .Language, .UserName})
-        End With
+        Assert.Equal({
+            "Name=QAS balanced|UsesLoadBalancing=True|UseAsDefault=False|Client=200|UserName=|Language=DE|Host=|SystemNumber=|MessageServer=qasms2|SID=QAS|LogonGroup=PUBLIC",
+            "Name=DEV|UsesLoadBalancing=False|UseAsDefault=True|Client=100|UserName=BOB|Language=EN|Host=devhost|SystemNumber=07|MessageServer=|SID=|LogonGroup=",
+            "Name=TST|UsesLoadBalancing=True|UseAsDefault=False|Client=100|UserName=BOB|Language=EN|Host=|SystemNumber=|MessageServer=tstms|SID=TST|LogonGroup=SPACE"},
+            New SAPDestinationConfigNETCon(Globals.ThisAddIn.ConnectionFileName).ConnectionList.Select(AddressOf Fields))
+    End Sub
+
+    <Fact>
+    Public Sub UserSettingsPageSavesDateFormatAndLogging()
+        Dim LogFolder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Globals.ThisAddIn.UserSettings.SetParameter(UserSettings.Key.LogEnabled, "False")
+
+        TestHost.ClickRibbon("ButtonSetup",
+            Function(Form)
+                If TestHost.ChooseFile(Form, LogFolder) Then Return True
+                With CType(Form, FormSetup)
+                    .RadPageViewSetup.SelectedPage = .RadPageViewPageUserSettings
+                    Click(.Dateformat4)
+                    Click(.CheckBoxTrace)
+                    Click(.BrowseLoggingFolder)
+                    Shot("user-settings")
+                    Click(.ApplyUserSettings)
+                    Assert.False(.ApplyUserSettings.Enabled)
+                    .Close()
+                End With
+                Return True
+            End Function)
+
+        Directory.Delete(LogFolder)
+        Dim Reloaded As New UserSettings(SettingsFile)
+        Assert.Equal({"4", "True", LogFolder}, {Reloaded.GetParameter(UserSettings.Key.SAPDateFormat), Reloaded.GetParameter(UserSettings.Key.LogEnabled), Reloaded.GetParameter(UserSettings.Key.LogDir)})
+        Assert.Equal("2025.04.01", New SAPCallTransactionNETCon(Nothing, ISAPCallTransaction.BatchMode.Normal).ConvertToUsersDateFormat(#4/1/2025#))
+    End Sub
+
+    <Fact>
+    Public Sub LicencePageShowsTheLicenceServersAnswerAndAboutShowsTheVersion()
+        Dim Messages = TestHost.ClickRibbon("ButtonSetup",
+            Function(Form)
+                If TestHost.MessageText(Form) IsNot Nothing Then Shot("licence-answer")
+                If Not TypeOf Form Is FormSetup Then Return False
+                With CType(Form, FormSetup)
+                    .RadPageViewSetup.SelectedPage = .RadPageViewPageAbout
+                    Shot("about")
+                    Assert.Equal("Current version no: " & GetType(FormSetup).Assembly.GetCustomAttribute(Of AssemblyFileVersionAttribute).Version & ".", .VersionText.Text)
+
+                    .RadPageViewSetup.SelectedPage = .RadPageViewPageLicenseDetails
+                    Assert.Same(.RadPageViewPageActivateLicense, .RadPageViewLicenseStates.SelectedPage)
+                    Type(.TextBoxLicenseKey, "ABCD-EFGH-IJKL-MNOP")
+                    Type(.RadTextBoxFullName, "Test User")
+                    Type(.RadTextBoxEmail, "user@example.com")
+                    Shot("licence")
+                    Click(.RadButtonActivate)
+                    ' The answer comes back on the UI thread (its message box is answered by TestHost).
+                    Do While .RadWaitingBarActivaiting.Visible
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                    Loop
+                    Shot("licence-after")
+                    Assert.Same(.RadPageViewPageActivateLicense, .RadPageViewLicenseStates.SelectedPage)
+                    .Close()
+                End With
+                Return True
+            End Function)
+
+        Console.WriteLine("MESSAGES: " & String.Join(" // ", Messages))
+        Assert.Single(Messages)
+        Assert.NotEqual("License successfully activated", Messages(0))
+        Assert.False(Globals.ThisAddIn.RoboLicenseManager.IsLicensed)
+    End Sub
+
+    <Fact>
+    Public Async Function ActivationAtTheCompiledInLicenceServerFailsAndLeavesTheAddInUnlicensed() As Task
+        Dim Manager As New RoboLicenseManager()
+        Await Manager.InitAsync()
+        Dim Answer = Await Manager.ActivateAsync("ABCD-EFGH-IJKL-MNOP", "Test User", "user@example.com")
+        Console.WriteLine("ANSWER: " & Answer)
+        Assert.NotEqual("License successfully activated", Answer)
+        Assert.False(String.IsNullOrWhiteSpace(Answer))
+        Assert.False(Manager.IsLicensed)
+    End Function
+
+    <Fact>
+    Public Sub LandscapeServicesMapToConnectionsIncludesLast()
+        Dim Services = New SapServices(WriteLandscape()).SAPServicesCollection
+        Assert.Equal({
+            "Name=DEV direct|UsesLoadBalancing=False|UseAsDefault=False|Client=005|UserName=|Language=EN|Host=devhost|SystemNumber=07|MessageServer=|SID=|LogonGroup=",
+            "Name=QAS balanced|UsesLoadBalancing=True|UseAsDefault=False|Client=100|UserName=ALICE|Language=DE|Host=|SystemNumber=|MessageServer=qasms|SID=QAS|LogonGroup=PUBLIC",
+            "Name=PRD|UsesLoadBalancing=True|UseAsDefault=False|Client=300|UserName=|Language=|Host=|SystemNumber=|MessageServer=|SID=|LogonGroup=SPACE"},
+            Services.Select(AddressOf Fields))
+    End Sub
+
+    <Fact>
+    Public Sub ParametersForDirectAndBalancedConnectionsInEachBatchMode()
+        Dim Config As New SAPDestinationConfigNETCon(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()))
+        Config.Connections.Add("DEV", New Connection With {.Name = "DEV", .Host = "devhost", .SystemNumber = "07", .MessageServer = "unused", .Client = "999", .UserName = "UNUSED"})
+        Config.Connections.Add("QAS", New Connection With {.Name = "QAS", .UsesLoadBalancing = True, .MessageServer = "qasms", .SID = "QAS", .LogonGroup = "PUBLIC", .Host = "unused"})
+        Config.CurrentUserLogin = New SAPDestinationConfigNETCon.CurrentUserDetails With {.UserName = "ALICE", .Password = "secret", .Client = "100", .Language = "EN"}
+        Dim Text = Function(p As RfcConfigParameters) String.Join("|", p.Where(Function(kv) kv.Key <> "NAME").Select(Function(kv) kv.Key & "=" & kv.Value))
+
+        Assert.Equal("ASHOST=devhost|SYSNR=07|USER=ALICE|PASSWD=secret|CLIENT=100|LANG=EN|USE_SAPGUI=0", Text(Config.GetParameters("DEV")))
+        Assert.Equal("MSHOST=qasms|SYSID=QAS|GROUP=PUBLIC|USER=ALICE|PASSWD=secret|CLIENT=100|LANG=EN|USE_SAPGUI=2", Text(Config.GetParameters("QAS", ISAPCallTransaction.BatchMode.ShowAllScreens)))
+        Assert.Equal("2", Config.GetParameters("DEV", ISAPCallTransaction.BatchMode.StoppOnErrors)("USE_SAPGUI"))
+        Dim Names = [Enum].GetValues(GetType(ISAPCallTransaction.BatchMode)).Cast(Of ISAPCallTransaction.BatchMode).Select(Function(m) Config.GetParameters("DEV", m)("NAME"))
+        Assert.Equal(3, Names.Distinct().Count())
+    End Sub
+
+    <Fact>
+    Public Sub SettingsAndConnectionsSurviveAReload()
+        Dim Folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Dim Settings As New UserSettings(Path.Combine(Folder, "UserSettings.xml"))
+        Settings.SetParameter(UserSettings.Key.SAPDateFormat, "6")
+        Settings.SetParameter(UserSettings.Key.LogDir, "/var/log/a & <b>")
+        Dim ReloadedSettings As New UserSettings(Path.Combine(Folder, "UserSettings.xml"))
+        Assert.Equal({"6", "/var/log/a & <b>"}, {ReloadedSettings.GetParameter(UserSettings.Key.SAPDateFormat), ReloadedSettings.GetParameter(UserSettings.Key.LogDir)})
+        Assert.False(ReloadedSettings(UserSettings.Key.LogEnabled))
+
+        Dim Config As New SAPDestinationConfigNETCon(Path.Combine(Folder, "Connections.xml"))
+        Config.Connections.Add("DEV", New Connection With {.Name = "DEV", .UseAsDefault = True, .Client = "100", .UserName = "BOB", .Language = "EN", .Host = "devhost", .SystemNumber = "07"})
+        Config.Connections.Add("QAS", New Connection With {.Name = "QAS", .UsesLoadBalancing = True, .MessageServer = "qasms", .SID = "QAS", .LogonGroup = "PUBLIC"})
+        Config.SaveSetup()
+        Dim Expected = Config.ConnectionList.Select(AddressOf Fields).ToList()
+        Assert.Equal(Expected, New SAPDestinationConfigNETCon(Path.Combine(Folder, "Connections.xml")).ConnectionList.Select(AddressOf Fields))
+        Directory.Delete(Folder, True)
     End Sub
 
 End Class

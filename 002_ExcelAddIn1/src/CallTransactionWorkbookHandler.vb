@@ -241,7 +241,8 @@ Partial Public Class CallTransactionWorkbookHandler
         Dim F As New FormMessageTable(MessageList)
         F.ShowDialog()
         If F.ChangesAccepted Then
-            WriteMessages()
+            ' The form edits a sorted copy of the list; rows deleted there are only missing from that copy.
+            WriteMessages(F.MessageTable)
             WriteDataHeaders()
             If ExcelHelper.ValueDate(RangeRecordedDate).Value < Today() Then
                 RangeLastChangedDate.Value = Today()

@@ -131,6 +131,8 @@ Public Class FormActionSetup
         Dim selectedItem As IExecutionStep = ListBoxSteps.SelectedItem
         If selectedItem IsNot Nothing Then
             ExecutionSteps.Remove(selectedItem)
+            ' The list's position would otherwise stay past its new end and the rebinding below throw (Mono).
+            CType(ListBoxSteps.BindingContext(ExecutionSteps), CurrencyManager).Refresh()
             ' A List(Of T) raises no change events, so the box picks up added or removed steps
             ' only after its data source is cleared and set again.
             ListBoxSteps.DataSource = Nothing

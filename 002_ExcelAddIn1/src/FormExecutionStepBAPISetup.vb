@@ -49,11 +49,11 @@ Public Class FormExecutionStepBAPISetup
 
         ' Adding a second binding to the same property throws, so each Add is preceded by Clear.
         TextBoxBAPIName.DataBindings.Clear()
-        TextBoxBAPIName.DataBindings.Add("Text", ExecutionStepBAPI, "BAPIName")
+        TextBoxBAPIName.DataBindings.Add("Text", ExecutionStepBAPI, "BAPIName", False, DataSourceUpdateMode.OnPropertyChanged)
         TextBoxName.DataBindings.Clear()
-        TextBoxName.DataBindings.Add("Text", ExecutionStepBAPI, "Name")
+        TextBoxName.DataBindings.Add("Text", ExecutionStepBAPI, "Name", False, DataSourceUpdateMode.OnPropertyChanged)
         TextBoxDescription.DataBindings.Clear()
-        TextBoxDescription.DataBindings.Add("Text", ExecutionStepBAPI, "Description")
+        TextBoxDescription.DataBindings.Add("Text", ExecutionStepBAPI, "Description", False, DataSourceUpdateMode.OnPropertyChanged)
         DataGridViewImports.DataSource = ExecutionStepBAPI.ImportList
         DataGridViewExports.DataSource = ExecutionStepBAPI.ExportList
 
@@ -259,7 +259,11 @@ Public Class FormExecutionStepBAPISetup
                 RadioButtonParameter.Checked = True
         End Select
 
-        ' reset databindings
+        ' reset databindings (Mono keeps a cleared binding hooked to its control, still writing into the
+        ' field it was bound to, so the old bindings are set to Never first)
+        For Each OldBinding As Binding In New Control() {TextBoxFixedValue, ComboBoxDataFieldName, ComboBoxParameterName}.SelectMany(Function(c) c.DataBindings.Cast(Of Binding))
+            OldBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
+        Next
         TextBoxFixedValue.DataBindings.Clear()
         TextBoxFixedValue.DataBindings.Add("Text", currentField, "FixedValue")
         ComboBoxDataFieldName.DataBindings.Clear()
@@ -371,7 +375,10 @@ Public Class FormExecutionStepBAPISetup
                 RadioButtonToExcel.Checked = True
         End Select
 
-        ' reset databindings
+        ' reset databindings (old ones set to Never first, as above)
+        For Each OldBinding As Binding In ComboBoxDataToExcelField.DataBindings
+            OldBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
+        Next
         ComboBoxDataToExcelField.DataBindings.Clear()
         ' The spreadsheet target for an export field is stored in the same DataField property that
         ' import fields use for their source column.

@@ -73,7 +73,11 @@ Public Class FormFileDefinition
         If Action IsNot Nothing Then
             ' A property can hold only one binding, so the old binding is cleared before binding
             ' to the newly selected action. Edits in these controls are written straight into that
-            ' Action object.
+            ' Action object. Mono keeps a cleared binding hooked to its control, still writing into
+            ' the action it was bound to, so the old bindings are set to Never first.
+            For Each OldBinding As Binding In New Control() {TextBoxName, TextBoxDescription, TextBoxMenuText, CheckBoxActive}.SelectMany(Function(c) c.DataBindings.Cast(Of Binding))
+                OldBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
+            Next
             TextBoxName.DataBindings.Clear()
             TextBoxName.DataBindings.Add("Text", Action, "Name")
             TextBoxDescription.DataBindings.Clear()
@@ -217,6 +221,8 @@ Public Class FormFileDefinition
         If Action IsNot Nothing Then
             'Operate accordingly to selection
             Me.FileDefinition.Actions.Remove(Action)
+            ' The list's position would otherwise stay past its new end and the rebinding below throw (Mono).
+            CType(ListBoxActions.BindingContext(Me.FileDefinition.Actions), CurrencyManager).Refresh()
             'Added a 'Refresh' for the ListBoxActions
             ListBoxActions.DataSource = Nothing
             ListBoxActions.DataSource = Me.FileDefinition.Actions

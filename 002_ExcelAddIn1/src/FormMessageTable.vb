@@ -262,6 +262,10 @@ Public Class FormMessageTable
         Me.DataGridView1.DataSource = Nothing
 
         DataBindGrid()
+        ' A deletion is a change to save, as an edit is.
+        ButtonOK.Text = "Save Changes"
+        ButtonCancel.Visible = True
+        Status = StatusType.DataChanged
     End Sub
 #End Region
 End Class

@@ -149,6 +149,13 @@ Public Class FormSetup
         End If
 
         If selectedConnection IsNot Nothing Then
+            ' Under Mono a cleared binding stays hooked to its control and would still write the
+            ' next edit into the connection shown before, so the old bindings stop writing first.
+            For Each boundControl As Control In {TextBoxName, CheckBoxDefault, RadioButtonLoadBalancingYes, TextBoxHost, TextBoxSystemNumber, TextBoxMessageServer, TextBoxSID, TextBoxLogonGroup, TextBoxUserName, TextBoxClient, TextBoxLanguage}
+                For Each oldBinding As Binding In boundControl.DataBindings
+                    oldBinding.DataSourceUpdateMode = DataSourceUpdateMode.Never
+                Next
+            Next
             'add binding connection 
             TextBoxName.DataBindings.Clear()
             TextBoxName.DataBindings.Add("Text", selectedConnection, "Name")

@@ -191,14 +191,14 @@ Public Class SapServicesPicker
         ' The drop-down is bound to _services, so its index is also the index into the list.
         _serviceSelected = _services.Item(index)
         Me.SapServicePickerFormState = SapServicePickerState.Apply
-        ' The form is hidden rather than closed so the caller can still read SelectedService and
-        ' the state.
-        Me.Hide()
+        ' Setting DialogResult ends ShowDialog and hides the form, so the caller can still read
+        ' SelectedService and the state. (Hide alone leaves the owner disabled under Mono.)
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub Cancel_Click(sender As Object, e As EventArgs) Handles Cancel.Click
         Me.SapServicePickerFormState = SapServicePickerState.Blank
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub Connections_SelectedIndexChanged(sender As Object, e As PositionChangedEventArgs) Handles Connections.SelectedIndexChanged
