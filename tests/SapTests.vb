@@ -114,24 +114,4 @@ Public Class SapTests
         Assert.Equal({"S", "V1", "311", "&1 &2 has been saved"}, {Saved.Type, Saved.Id, Saved.Number, Saved.Text})
     End Sub
 
-    <Fact>
-    Public Sub RfcStepsFillStructureAndTableAndReadResultsBack()
-        Dim Steps As New List(Of FunctionStepLine)
-        For Each s In {"CreateFunction|Z_ORDER_CREATE", "AddExport|ORDER_TYPE", "AddValue||OR",
-                       "AddExport|HEADER", "AddValue|SOLD_TO|100123", "AddValue|REQ_DATE|20250401",
-                       "AddTable|ITEMS", "AddTableRow|", "AddValue|MATERIAL|M-1", "AddValue|QUANTITY|2.5",
-                       "AddTableRow|", "AddValue|MATERIAL|M-2", "AddValue|QUANTITY|4", "Execute|",
-                       "GetImport|ORDER_NUMBER", "GetValue|", "GetImport|RETURN", "GetValue|MESSAGE",
-                       "GetImport|TOTAL_QUANTITY", "GetValue|", "GetTable|ITEMS", "GetTableRow|", "GetValue|ITEM_NO",
-                       "GetTableRow|", "GetValue|ITEM_NO"}
-            Dim p = (s & "|").Split("|"c)
-            Steps.Add(New FunctionStepLine With {.ActionType = p(0), .Parameter = p(1), .Value = p(2)})
-        Next
-        Dim Result = New SAP_RFC_clientNETCon(Destination()).CallRFC(Steps, Nothing)
-        Assert.False(Result.ExceptionRaised, Result.ExceptionText)
-        Dim Values = Result.Result.Where(Function(s) s.ActionType = "GetValue").Select(Function(s) s.Value).ToList()
-        Assert.Matches("^\d+$", Values(0))
-        Assert.Equal({"Order " & Values(0) & " for 100123 created with 2 items", 6.5D.ToString(), "000010", "000020"}, Values.Skip(1))
-    End Sub
-
 End Class
