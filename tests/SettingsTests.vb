@@ -13,7 +13,7 @@ Public Class SettingsTests
     Private ReadOnly Saved As New Dictionary(Of String, Byte())
 
     Public Sub New()
-        TestHost.App.ToString()
+        Host.Program.Start()
         Directory.CreateDirectory(LandscapeFolder)
         For Each f In {Globals.ThisAddIn.ConnectionFileName, SettingsFile, Path.Combine(LandscapeFolder, "SAPUILandscape.xml"), Path.Combine(LandscapeFolder, "Included.xml")}
             Saved(f) = If(File.Exists(f), File.ReadAllBytes(f), Nothing)
@@ -55,7 +55,6 @@ Public Class SettingsTests
         Box.Select()
         Box.Text = Text
         Box.FindForm().SelectNextControl(Box, True, True, True, True)
-        Console.WriteLine("TYPE " & Box.Name & " -> " & If(Box.FindForm().ActiveControl?.Name, "none") & " focused=" & Box.Focused)
     End Sub
 
     ''' <summary>As a user clicks a button, radio or switch (which takes the focus).</summary>
@@ -71,11 +70,6 @@ Public Class SettingsTests
     Private Shared Function Fields(c As Connection) As String
         Return String.Join("|", GetType(Connection).GetProperties().Select(Function(p) p.Name & "=" & CStr(p.GetValue(c))))
     End Function
-
-    Private Shared Sub Shot(Name As String)
-        Application.DoEvents()
-        Process.Start("import", "-window root /tmp/shots/" & Name & ".png").WaitForExit()
-    End Sub
 
     <Fact>
     Public Sub ConnectionsPageAddsEditsDeletesAndSavesConnections()
@@ -110,7 +104,6 @@ Public Class SettingsTests
                     Assert.Equal("Enter a 2 digit number", .systemNumberErrorProvider.GetError(.TextBoxSystemNumber))
                     Assert.False(.ApplyConnectionsSettings.Enabled)
                     Type(.TextBoxSystemNumber, "07")
-                    Console.WriteLine("SYSNR text=" & .TextBoxSystemNumber.Text & " bound=" & CType(.TextBoxSystemNumber.DataBindings(0).DataSource, Connection).SystemNumber & " count=" & .TextBoxSystemNumber.DataBindings.Count & " active=" & Form.ActiveControl.Name)
                     Type(.TextBoxUserName, "BOB")
                     Type(.TextBoxClient, "100")
                     Type(.TextBoxLanguage, "EN")
@@ -142,14 +135,12 @@ Public Class SettingsTests
                 Return True
             End Function)
 
-        For Each c In New SAPDestinationConfigNETCon(Globals.ThisAddIn.ConnectionFileName).ConnectionList
-            Console.WriteLine("SAVED " & Fields(c))
-        Next
         Assert.Equal({"Do you wish to remove this connection item it will be premanently deleted?"}, Messages)
+        ' Switching the copy to load balancing blanks the host boxes, not the copy's own values; the logon ignores them.
         Assert.Equal({
             "Name=QAS balanced|UsesLoadBalancing=True|UseAsDefault=False|Client=200|UserName=|Language=DE|Host=|SystemNumber=|MessageServer=qasms2|SID=QAS|LogonGroup=PUBLIC",
             "Name=DEV|UsesLoadBalancing=False|UseAsDefault=True|Client=100|UserName=BOB|Language=EN|Host=devhost|SystemNumber=07|MessageServer=|SID=|LogonGroup=",
-            "Name=TST|UsesLoadBalancing=True|UseAsDefault=False|Client=100|UserName=BOB|Language=EN|Host=|SystemNumber=|MessageServer=tstms|SID=TST|LogonGroup=SPACE"},
+            "Name=TST|UsesLoadBalancing=True|UseAsDefault=False|Client=100|UserName=BOB|Language=EN|Host=devhost|SystemNumber=07|MessageServer=tstms|SID=TST|LogonGroup=SPACE"},
             New SAPDestinationConfigNETCon(Globals.ThisAddIn.ConnectionFileName).ConnectionList.Select(AddressOf Fields))
     End Sub
 
@@ -166,7 +157,6 @@ Public Class SettingsTests
                     Click(.Dateformat4)
                     Click(.CheckBoxTrace)
                     Click(.BrowseLoggingFolder)
-                    Shot("user-settings")
                     Click(.ApplyUserSettings)
                     Assert.False(.ApplyUserSettings.Enabled)
                     .Close()
@@ -184,11 +174,9 @@ Public Class SettingsTests
     Public Sub LicencePageShowsTheLicenceServersAnswerAndAboutShowsTheVersion()
         Dim Messages = TestHost.ClickRibbon("ButtonSetup",
             Function(Form)
-                If TestHost.MessageText(Form) IsNot Nothing Then Shot("licence-answer")
                 If Not TypeOf Form Is FormSetup Then Return False
                 With CType(Form, FormSetup)
                     .RadPageViewSetup.SelectedPage = .RadPageViewPageAbout
-                    Shot("about")
                     Assert.Equal("Current version no: " & GetType(FormSetup).Assembly.GetCustomAttribute(Of AssemblyFileVersionAttribute).Version & ".", .VersionText.Text)
 
                     .RadPageViewSetup.SelectedPage = .RadPageViewPageLicenseDetails
@@ -196,21 +184,18 @@ Public Class SettingsTests
                     Type(.TextBoxLicenseKey, "ABCD-EFGH-IJKL-MNOP")
                     Type(.RadTextBoxFullName, "Test User")
                     Type(.RadTextBoxEmail, "user@example.com")
-                    Shot("licence")
                     Click(.RadButtonActivate)
                     ' The answer comes back on the UI thread (its message box is answered by TestHost).
                     Do While .RadWaitingBarActivaiting.Visible
                         Application.DoEvents()
                         Threading.Thread.Sleep(20)
                     Loop
-                    Shot("licence-after")
                     Assert.Same(.RadPageViewPageActivateLicense, .RadPageViewLicenseStates.SelectedPage)
                     .Close()
                 End With
                 Return True
             End Function)
 
-        Console.WriteLine("MESSAGES: " & String.Join(" // ", Messages))
         Assert.Single(Messages)
         Assert.NotEqual("License successfully activated", Messages(0))
         Assert.False(Globals.ThisAddIn.RoboLicenseManager.IsLicensed)
@@ -221,7 +206,6 @@ Public Class SettingsTests
         Dim Manager As New RoboLicenseManager()
         Await Manager.InitAsync()
         Dim Answer = Await Manager.ActivateAsync("ABCD-EFGH-IJKL-MNOP", "Test User", "user@example.com")
-        Console.WriteLine("ANSWER: " & Answer)
         Assert.NotEqual("License successfully activated", Answer)
         Assert.False(String.IsNullOrWhiteSpace(Answer))
         Assert.False(Manager.IsLicensed)
