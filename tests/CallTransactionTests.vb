@@ -7,8 +7,15 @@ Imports Excel = Microsoft.Office.Interop.Excel
 ' in a temporary folder; the other jobs work on copies of it.
 Public Class CallTransactionTests
 
-    Private Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "CallTransactionTests")
+    Private Shared ReadOnly Folder As String = NewFolder(Path.Combine(Path.GetTempPath(), "CallTransactionTests"))
     Private Shared RecordedFile As String
+
+    ''' <summary>This run's folder (the files of an earlier run are removed).</summary>
+    Private Shared Function NewFolder(Folder As String) As String
+        If Directory.Exists(Folder) Then Directory.Delete(Folder, True)
+        Directory.CreateDirectory(Folder)
+        Return Folder
+    End Function
 
     ''' <summary>The SAP stand-in as the default connection, written through the add-in's own settings classes.</summary>
     Private Shared Sub UseSapStandIn()
@@ -87,7 +94,6 @@ Public Class CallTransactionTests
     ''' <summary>J6 once per run; its saved workbook is the base of the other jobs.</summary>
     Private Shared Function RecordVA01(Optional EditBDC As Action(Of FormBDCTable) = Nothing) As String
         UseSapStandIn()
-        Directory.CreateDirectory(Folder)
         Dim File = Path.Combine(Folder, "VA01 " & Guid.NewGuid().ToString("N") & ".xlsx")
         Dim Transaction = Function(Form As Form) As Boolean
                               If TypeOf Form Is FormInputTypes Then
@@ -147,6 +153,7 @@ Public Class CallTransactionTests
         Assert.Equal("&1 &2 has been saved", ExcelHelper.ReadTable(CType(Wb.Worksheets("Messages"), Excel.Worksheet)).Rows(0)("Text"))
         Wb.Close()
     End Sub
+
     <Theory>
     <InlineData("CheckBoxNormal")>
     <InlineData("CheckBoxStopOnError")>
@@ -165,10 +172,12 @@ Public Class CallTransactionTests
         Assert.Equal({4, 3, 4}, {6, 7, 8}.Select(Function(r) CInt(MessageCell(Wb, r).Interior.ColorIndex)))
         Dim Learnt = ExcelHelper.ReadTable(CType(Wb.Worksheets("Messages"), Excel.Worksheet)).Select("Id = '00' AND Number = '055'").Single()
         Assert.Equal({"E", "Fill in all required entry fields (&)"}, {Learnt("Type"), Learnt("Text")})
-        Assert.True(Ribbon.CheckBoxNormal.Checked Xor Ribbon.CheckBoxStopOnError.Checked Xor Ribbon.CheckBoxShowAllScreens.Checked)
+        Dim Modes = {Ribbon.CheckBoxNormal, Ribbon.CheckBoxStopOnError, Ribbon.CheckBoxShowAllScreens}
+        Assert.Equal({ModeCheckBox}, Modes.Where(Function(c) c.Checked).Select(Function(c) c.Name))
         ClickRibbon("CheckBoxNormal")
         Wb.Close()
     End Sub
+
     <Fact>
     Public Sub LoopUploadGroupsRowsByHeaderKeyAndRetries()
         Dim Wb = OpenUploadWorkbook()
@@ -207,6 +216,7 @@ Public Class CallTransactionTests
         Assert.Equal("Returns " & (CInt(Posted.Groups(1).Value) + 7) & " has been saved ", MessageCell(Wb, 8).Value)
         Wb.Close()
     End Sub
+
     ''' <summary>Clicks Edit Recording, lets Change edit the grid of FormBDCTable and saves.</summary>
     Private Shared Sub EditRecording(Change As Action(Of FormBDCTable))
         ClickRibbon("ButtonEditRecording", Function(Form)
@@ -242,6 +252,7 @@ Public Class CallTransactionTests
         Assert.Equal(4, CInt(Header(Wb, "VBAK-SPART").Interior.ColorIndex))
         Wb.Close()
     End Sub
+
     ''' <summary>Clicks Edit Messages, lets Change edit the grid of FormMessageTable and saves.</summary>
     Private Shared Sub EditMessages(Change As Action(Of FormMessageTable))
         ClickRibbon("ButtonEditMessages", Function(Form)
@@ -276,6 +287,7 @@ Public Class CallTransactionTests
         Assert.True(Saved.IsSuccessMessage)
         Wb.Close()
     End Sub
+
     <Fact>
     Public Sub RegenerateDataSheetRebuildsAllHeaders()
         Dim Wb = OpenUploadWorkbook()
@@ -292,10 +304,10 @@ Public Class CallTransactionTests
         Assert.Equal(Books, App.Workbooks.Count)
         Wb.Close()
     End Sub
+
     <Fact>
     Public Sub ConvertOldWorkbookToTheTemplate()
         Host.Program.Start()
-        Directory.CreateDirectory(Folder)
         Dim Name = "Old " & Guid.NewGuid().ToString("N")
         Dim OldFile = Path.Combine(Folder, Name & ".xls")
         ' The old layout: Data with the description in A1; BDC with a header row and 19 columns per line (10 input
@@ -340,6 +352,7 @@ Public Class CallTransactionTests
         Assert.Equal("VA01", CType(Wb.Worksheets("Info"), Excel.Worksheet).Range("Transaction").Value)
         Wb.Close()
     End Sub
+
     <Fact>
     Public Sub UnlicensedUploadOfMoreThanThreeRowsSendsNothing()
         Dim Wb = OpenUploadWorkbook()

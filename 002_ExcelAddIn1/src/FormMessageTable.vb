@@ -71,7 +71,9 @@ Public Class FormMessageTable
     Private Sub DataBindGrid()
         ' Column names must match the MessageLine property names, including the spelling
         ' "SupressMessage", or the lookups below fail.
-        DataGridView1.DataSource = MessageTable
+        ' Through a BindingList over the same list: Mono's grid lets the user edit only a list that says it allows
+        ' editing.
+        DataGridView1.DataSource = New System.ComponentModel.BindingList(Of MessageLine)(MessageTable) With {.AllowNew = False}
 
         DataGridView1.Columns("Type").HeaderText = "Type"
         DataGridView1.Columns("Id").HeaderText = "Id"
