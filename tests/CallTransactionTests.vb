@@ -155,16 +155,19 @@ Public Class CallTransactionTests
     End Sub
 
     <Theory>
-    <InlineData("CheckBoxNormal")>
-    <InlineData("CheckBoxStopOnError")>
-    <InlineData("CheckBoxShowAllScreens")>
-    Public Sub UploadSelectionSendsOneCallPerRow(ModeCheckBox As String)
+    <InlineData("CheckBoxNormal", "N")>
+    <InlineData("CheckBoxStopOnError", "E")>
+    <InlineData("CheckBoxShowAllScreens", "A")>
+    Public Sub UploadSelectionSendsOneCallPerRow(ModeCheckBox As String, ModeVal As String)
         Dim Wb = OpenUploadWorkbook()
+        Dim Log = SAP.Middleware.Connector.SapSystem.Current.CallLog
+        Dim Logged = Log.Count
         ClickRibbon(ModeCheckBox)
         Fill(Wb, 6, "VBAK-AUART", "OR", "VBAK-VKORG", "1000", "KUAGV-KUNNR", "100123", "RV45A-KETDAT", "01.04.2025")
         Fill(Wb, 7, "VBAK-AUART", "OR", "VBAK-VKORG", "1000", "RV45A-KETDAT", "01.04.2025")
         Fill(Wb, 8, "VBAK-AUART", "RE", "VBAK-VKORG", "2000", "KUAGV-KUNNR", "100124", "RV45A-KETDAT", #4/2/2025#)
         Assert.Empty(Upload(Wb, "6:8", Dialogs()))
+        Assert.Equal({"VA01 " & ModeVal, "VA01 " & ModeVal, "VA01 " & ModeVal}, Log.Skip(Logged).Select(Function(c) String.Join(" ", c)))
         Dim Posted = System.Text.RegularExpressions.Regex.Match(CStr(MessageCell(Wb, 6).Value), "^Standard Order (\d+) has been saved $")
         Assert.True(Posted.Success, CStr(MessageCell(Wb, 6).Value))
         Assert.Equal("Fill in all required entry fields (KUAGV-KUNNR) ", MessageCell(Wb, 7).Value)

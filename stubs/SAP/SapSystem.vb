@@ -43,6 +43,8 @@ Namespace SAP.Middleware.Connector
         End Property
 
         Private ReadOnly Root As XElement
+        ''' <summary>The batch-input log: TCODE and MODE_VAL of each ABAP4_CALL_TRANSACTION, oldest first.</summary>
+        Friend ReadOnly CallLog As New List(Of String())
         Private ReadOnly Structures As New Dictionary(Of String, RfcStructureMetadata)(StringComparer.OrdinalIgnoreCase)
         Private ReadOnly Functions As New Dictionary(Of String, RfcFunctionMetadata)(StringComparer.OrdinalIgnoreCase)
         Private ReadOnly Numbers As New Dictionary(Of String, Long)
@@ -338,7 +340,8 @@ Namespace SAP.Middleware.Connector
 
         ''' <summary>ABAP4_CALL_TRANSACTION: TCODE, MODE_VAL and USING_TAB in; MESS_TAB (one message) and SUBRC out.</summary>
         Private Sub CallTransaction(f As RfcFunction, s As SapSession)
-            ' In-process there are no screens to show, so MODE_VAL "A" and "E" run like "N".
+            ' In-process there are no screens to show, so MODE_VAL "A" and "E" run like "N"; the log keeps what was asked.
+            CallLog.Add({f.GetString("TCODE"), f.GetString("MODE_VAL")})
             Dim m = RunTransaction(f.GetString("TCODE"), BdcLines(f.GetTable("USING_TAB")), s)
             f.SetValue("SUBRC", If(m.Type = "E", 1001, 0))
             WriteMessage(f.GetTable("MESS_TAB"), f.GetString("TCODE"), m, s)
