@@ -19,7 +19,7 @@ Public Class CallTransactionTests
 
     ''' <summary>The SAP stand-in as the default connection, written through the add-in's own settings classes.</summary>
     Private Shared Sub UseSapStandIn()
-        Host.Program.Start()
+        TestHost.OnUiThread(AddressOf Host.Program.Start)
         Dim Config As New SAPDestinationConfigNETCon(Globals.ThisAddIn.ConnectionFileName)
         For Each Con In Config.ConnectionList
             Con.UseAsDefault = False
@@ -310,7 +310,7 @@ Public Class CallTransactionTests
 
     <Fact>
     Public Sub ConvertOldWorkbookToTheTemplate()
-        Host.Program.Start()
+        TestHost.OnUiThread(AddressOf Host.Program.Start)
         Dim Name = "Old " & Guid.NewGuid().ToString("N")
         Dim OldFile = Path.Combine(Folder, Name & ".xls")
         ' The old layout: Data with the description in A1; BDC with a header row and 19 columns per line (10 input
@@ -378,7 +378,7 @@ Public Class CallTransactionTests
     <InlineData("6", "2025-04-07")>
     <InlineData("9", "07.04.2025")>
     Public Sub DatesGoToSapInTheSAPDateFormatSetting(Setting As String, Expected As String)
-        Host.Program.Start()
+        TestHost.OnUiThread(AddressOf Host.Program.Start)
         Globals.ThisAddIn.UserSettings.SetParameter(UserSettings.Key.SAPDateFormat, Setting)
         Assert.Equal(Expected, New SAPCallTransactionNETCon(Nothing, ISAPCallTransaction.BatchMode.Normal).ConvertToUsersDateFormat(#4/7/2025#))
         Assert.Equal(If(Setting = "9", "1", Setting), Globals.ThisAddIn.UserSettings.GetParameter(UserSettings.Key.SAPDateFormat))

@@ -14,7 +14,7 @@ Public Class FullFunctionTests
     Private Const ConnectionName = "FullFunctionTests"
 
     Public Sub New()
-        Host.Program.Start()
+        TestHost.OnUiThread(AddressOf Host.Program.Start)
         Dim Connections = Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections
         If Not Connections.ContainsKey(ConnectionName) Then
             Connections.Add(ConnectionName, New Connection With {.Name = ConnectionName, .Host = "sapdev", .SystemNumber = "00"})

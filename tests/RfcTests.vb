@@ -23,7 +23,7 @@ Public Class RfcTests
     Private Shared ReadOnly DataNames As String() = {"MessageFromSAP", "HeaderSoldTo", "PurchNo", "ReqDate", "Material", "Quantity", "OrderNumber", "Result"}
 
     Public Sub New()
-        Host.Program.Start()
+        TestHost.OnUiThread(AddressOf Host.Program.Start)
         Dim Connections = Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections
         If Not Connections.ContainsKey(ConnectionName) Then
             Connections.Add(ConnectionName, New Connection With {.Name = ConnectionName, .Host = "sapdev", .SystemNumber = "00"})

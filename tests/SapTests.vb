@@ -40,7 +40,7 @@ Public Class SapTests
 
     <Fact>
     Public Sub LoginFormStaysOpenOnWrongPasswordAndClosesAfterPing()
-        Host.Program.Start()
+        TestHost.OnUiThread(AddressOf Host.Program.Start)
         Dim Saved = Globals.ThisAddIn.SAPDestinationConfigurationNETCon
         ' A configuration of its own, so the add-in's connections file is not touched.
         Dim File = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
@@ -48,9 +48,12 @@ Public Class SapTests
         Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections.Add("DEV", New Connection With {
             .Name = "DEV", .Host = "sapdev", .SystemNumber = "00", .UseAsDefault = True, .UserName = "ALICE", .Client = "100", .Language = "EN"})
         Try
-            Dim Login As New LoginFormNETCon
+            Dim Login As LoginFormNETCon = Nothing
             Dim Tries = 0
-            Dim Shown = TestHost.Answer(Sub() Login.ShowDialog(),
+            Dim Shown = TestHost.Answer(Sub()
+                                            Login = New LoginFormNETCon
+                                            Login.ShowDialog()
+                                        End Sub,
                 Function(f)
                     If f Is Login AndAlso Login.Visible Then
                         Tries += 1
@@ -63,8 +66,11 @@ Public Class SapTests
             Assert.Equal(2, Tries)
             Assert.False(Login.LoginAborted)
             Assert.Equal("DEV", Login.DestinationName)
-            Dim Cancelled As New LoginFormNETCon
-            TestHost.Answer(Sub() Cancelled.ShowDialog(),
+            Dim Cancelled As LoginFormNETCon = Nothing
+            TestHost.Answer(Sub()
+                                Cancelled = New LoginFormNETCon
+                                Cancelled.ShowDialog()
+                            End Sub,
                 Function(f)
                     If f Is Cancelled Then Cancelled.Cancel.PerformClick()
                     Return f Is Cancelled

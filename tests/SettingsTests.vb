@@ -13,7 +13,7 @@ Public Class SettingsTests
     Private ReadOnly Saved As New Dictionary(Of String, Byte())
 
     Public Sub New()
-        Host.Program.Start()
+        TestHost.OnUiThread(AddressOf Host.Program.Start)
         Directory.CreateDirectory(LandscapeFolder)
         For Each f In {Globals.ThisAddIn.ConnectionFileName, SettingsFile, Path.Combine(LandscapeFolder, "SAPUILandscape.xml"), Path.Combine(LandscapeFolder, "Included.xml")}
             Saved(f) = If(File.Exists(f), File.ReadAllBytes(f), Nothing)

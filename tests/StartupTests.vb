@@ -8,7 +8,7 @@ Public Class StartupTests
 
     Private Shared ReadOnly Property AddIn As ThisAddIn
         Get
-            Host.Program.Start()
+            TestHost.OnUiThread(AddressOf Host.Program.Start)
             Return Globals.ThisAddIn
         End Get
     End Property

@@ -11,16 +11,48 @@ Public Module TestHost
     ''' <summary>The Excel stand-in's Application with the add-in started (once per test run).</summary>
     Public ReadOnly Property App As Excel.Application
         Get
-            Return Host.Program.Start()
+            Return OnUiThread(Function() Host.Program.Start())
         End Get
     End Property
 
     Friend ReadOnly Property Ribbon As ExcelAddIn1.Ribbon1
         Get
-            Host.Program.Start()
-            Return ExcelAddIn1.Globals.Ribbons.Ribbon1
+            Return OnUiThread(Function()
+                                  Host.Program.Start()
+                                  Return ExcelAddIn1.Globals.Ribbons.Ribbon1
+                              End Function)
         End Get
     End Property
+
+    Private UiThread As Control
+
+    ''' <summary>Runs work on one thread with a message loop, as the host's UI thread runs the add-in (xunit moves tests
+    ''' between pool threads, and WinForms dialogs, timers and background-work completions belong to one thread).</summary>
+    Public Function OnUiThread(Of T)(work As Func(Of T)) As T
+        If UiThread Is Nothing Then
+            Dim Ready As New Threading.ManualResetEvent(False)
+            Dim Thread As New Threading.Thread(Sub()
+                                                   UiThread = New Control()
+                                                   UiThread.CreateControl()
+                                                   Ready.Set()
+                                                   Application.Run()
+                                               End Sub) With {.IsBackground = True}
+            Thread.SetApartmentState(Threading.ApartmentState.STA)
+            Thread.Start()
+            Ready.WaitOne()
+        End If
+        If Not UiThread.InvokeRequired Then Return work()
+        Dim Result As T, Failure As Exception = Nothing
+        UiThread.Invoke(New Action(Sub()
+                                       Try
+                                           Result = work()
+                                       Catch ex As Exception
+                                           Failure = ex
+                                       End Try
+                                   End Sub))
+        If Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Failure).Throw()
+        Return Result
+    End Function
 
     ''' <summary>Clicks the ribbon control of that Name, answering its dialogs; returns the message box texts shown.</summary>
     Public Function ClickRibbon(controlName As String, Optional handler As Func(Of Form, Boolean) = Nothing) As List(Of String)
@@ -36,6 +68,10 @@ Public Module TestHost
     ''' it; it must close the dialog). Message boxes are recorded first and, unless handler deals with them, closed with
     ''' their default button (OK, or Yes). Returns the message box texts. A dialog left open for 30 s is closed and fails the call.</summary>
     Public Function Answer(action As Action, Optional handler As Func(Of Form, Boolean) = Nothing) As List(Of String)
+        Return OnUiThread(Function() AnswerHere(action, handler))
+    End Function
+
+    Private Function AnswerHere(action As Action, handler As Func(Of Form, Boolean)) As List(Of String)
         Dim messages As New List(Of String)
         Dim taken As New HashSet(Of Form)
         Dim failure As Exception = Nothing
@@ -70,14 +106,7 @@ Public Module TestHost
                     Next
                 End Sub
             timer.Start()
-            ' As on the host's UI thread: completions of background work come back through the message loop.
-            Dim context = Threading.SynchronizationContext.Current
-            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-            Try
-                action()
-            Finally
-                Threading.SynchronizationContext.SetSynchronizationContext(context)
-            End Try
+            action()
         End Using
         If failure IsNot Nothing Then Throw New Exception("Dialog handling failed: " & failure.Message, failure)
         Return messages
