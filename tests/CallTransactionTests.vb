@@ -220,22 +220,20 @@ Public Class CallTransactionTests
         Wb.Close()
     End Sub
 
-    ''' <summary>Clicks Edit Recording, lets Change edit the grid of FormBDCTable and saves.</summary>
-    Private Shared Sub EditRecording(Change As Action(Of FormBDCTable))
-        ClickRibbon("ButtonEditRecording", Function(Form)
-                                               Dim F = TryCast(Form, FormBDCTable)
-                                               If F Is Nothing Then Return False
-                                               Change(F)
-                                               F.ButtonOK.PerformClick()
-                                               Return True
-                                           End Function)
+    ''' <summary>Clicks the ribbon button, lets Change edit the grid of the form it opens and saves.</summary>
+    Private Shared Sub Edit(Of TForm As Form)(RibbonButton As String, Change As Action(Of TForm))
+        ClickRibbon(RibbonButton, Function(Form)
+                                      If Not TypeOf Form Is TForm Then Return False
+                                      Change(CType(Form, TForm))
+                                      Return Press(Form, "ButtonOK")
+                                  End Function)
     End Sub
 
     <Fact>
     Public Sub EditRecordingRewritesBDCAndHeaderColumns()
         Dim Wb = OpenUploadWorkbook()
         Dim KETDAT = Line(Wb, "RV45A-KETDAT").LineNum
-        EditRecording(Sub(F)
+        Edit(Of FormBDCTable)("ButtonEditRecording", Sub(F)
                           EditLine(F, "VBAK-SPART", "Skip", True)
                           EditLine(F, "VBAK-VTWEG", "FixedValue", True)
                           EditLine(F, "VBKD-BSTDK", "CopyFromLineNumber", CStr(KETDAT))
@@ -250,21 +248,10 @@ Public Class CallTransactionTests
         Assert.Equal("RV45A-KETDAT" & vbLf & "Req. Deliv. Date", Header(Wb, "RV45A-KETDAT").Value)
 
         ' A line taken back into the upload gets its column again, left of the message column.
-        EditRecording(Sub(F) EditLine(F, "VBAK-SPART", "Skip", False))
+        Edit(Of FormBDCTable)("ButtonEditRecording", Sub(F) EditLine(F, "VBAK-SPART", "Skip", False))
         Assert.Equal({8, 9}, {Header(Wb, "VBAK-SPART").Column, Data.Range("MessageFromSAP").Column})
         Assert.Equal(4, CInt(Header(Wb, "VBAK-SPART").Interior.ColorIndex))
         Wb.Close()
-    End Sub
-
-    ''' <summary>Clicks Edit Messages, lets Change edit the grid of FormMessageTable and saves.</summary>
-    Private Shared Sub EditMessages(Change As Action(Of FormMessageTable))
-        ClickRibbon("ButtonEditMessages", Function(Form)
-                                              Dim F = TryCast(Form, FormMessageTable)
-                                              If F Is Nothing Then Return False
-                                              Change(F)
-                                              F.ButtonOK.PerformClick()
-                                              Return True
-                                          End Function)
     End Sub
 
     <Fact>
@@ -275,11 +262,11 @@ Public Class CallTransactionTests
         Messages.Add(New MessageLine With {.Type = "E", .Id = "00", .Number = "055", .Language = "E", .Text = "Fill in all required entry fields (&)"})
         Globals.ThisAddIn.WorkbooksCallTransaction(Wb).WriteMessages(Messages)
         ' A deletion alone is saved, and so are the edits made afterwards.
-        EditMessages(Sub(F)
+        Edit(Of FormMessageTable)("ButtonEditMessages", Sub(F)
                          F.DataGridView1.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells("Id").Value) = "00").Selected = True
                          F.ButtonDelete.PerformClick()
                      End Sub)
-        EditMessages(Sub(F)
+        Edit(Of FormMessageTable)("ButtonEditMessages", Sub(F)
                          Dim Row = F.DataGridView1.Rows(0)
                          Row.Cells("IsSuccessMessage").Value = True
                          Row.Cells("RetryDelay").Value = "500"

@@ -9,21 +9,10 @@ Imports Excel = Microsoft.Office.Interop.Excel
 ' dialogs answered here as a user would, against the SAP stand-in's function modules; and the rule they rest on: the
 ' FileDefinition's round trip through the workbook's custom XML part (id in Parameters!A1).
 Public Class FullFunctionTests
-    Implements IDisposable
 
-    Private Const ConnectionName = "FullFunctionTests"
 
     Public Sub New()
-        TestHost.OnUiThread(AddressOf Host.Program.Start)
-        Dim Connections = Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections
-        If Not Connections.ContainsKey(ConnectionName) Then
-            Connections.Add(ConnectionName, New Connection With {.Name = ConnectionName, .Host = "sapdev", .SystemNumber = "00"})
-        End If
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections.Remove(ConnectionName)
-        Globals.ThisAddIn.SAPDestinationConfigurationNETCon.SaveSetup()
+        TestHost.UseSapConnection()
     End Sub
 
     ''' <summary>A full-function workbook made here (Data, Parameters, the document property), saved and opened as a user does.</summary>
@@ -58,24 +47,6 @@ Public Class FullFunctionTests
         Return Wb.CustomXMLParts.SelectByID(Id).XML
     End Function
 
-    Private Shared Function LogOn(Form As Form) As Boolean
-        Dim Login = TryCast(Form, LoginFormNETCon)
-        If Login Is Nothing Then Return False
-        Login.ConnectionList.SelectedValue = Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections(ConnectionName)
-        Login.TextBoxUserName.Text = "ALICE"
-        Login.TextBoxClient.Text = "100"
-        Login.TextBoxLanguage.Text = "EN"
-        Login.TextBoxPassword.Text = "Welcome1"
-        Login.OK.PerformClick()
-        Return True
-    End Function
-
-    ''' <summary>As a user types into a box and tabs on: focus, text, focus leaves (validation, binding).</summary>
-    Private Shared Sub Type(Box As Control, Text As String)
-        Box.Focus()
-        Box.Text = Text
-        Box.FindForm().SelectNextControl(Box, True, True, True, True)
-    End Sub
 
     Private Shared Sub Search(Setup As FormExecutionStepBAPISetup, Term As String)
         Type(Setup.TextBoxBAPIName, Term)

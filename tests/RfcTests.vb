@@ -7,9 +7,7 @@ Imports Excel = Microsoft.Office.Interop.Excel
 ' made here (sheets Data, FunctionStepList, Parameters), and the rules of SAP_RFC_clientNETCon.CallRFC they rest on,
 ' against the SAP stand-in's function module Z_ORDER_CREATE.
 Public Class RfcTests
-    Implements IDisposable
 
-    Private Const ConnectionName = "RfcTests"
 
     ' The order steps: "ActionType|Parameter|Value|DataName|Flags", flags D data field, K header key, S loop start,
     ' E loop end. Rows with the same sold-to party and purchase order form one order, each row adds an item.
@@ -23,16 +21,7 @@ Public Class RfcTests
     Private Shared ReadOnly DataNames As String() = {"MessageFromSAP", "HeaderSoldTo", "PurchNo", "ReqDate", "Material", "Quantity", "OrderNumber", "Result"}
 
     Public Sub New()
-        TestHost.OnUiThread(AddressOf Host.Program.Start)
-        Dim Connections = Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections
-        If Not Connections.ContainsKey(ConnectionName) Then
-            Connections.Add(ConnectionName, New Connection With {.Name = ConnectionName, .Host = "sapdev", .SystemNumber = "00"})
-        End If
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections.Remove(ConnectionName)
-        Globals.ThisAddIn.SAPDestinationConfigurationNETCon.SaveSetup()
+        TestHost.UseSapConnection()
     End Sub
 
     Private Shared Function Steps(Lines As IEnumerable(Of String)) As List(Of FunctionStepLine)
@@ -67,18 +56,6 @@ Public Class RfcTests
         Return App.Workbooks.Open(File)
     End Function
 
-    ''' <summary>Answers LoginFormNETCon with a valid logon on the test connection.</summary>
-    Private Shared Function LogOn(Form As Form) As Boolean
-        Dim Login = TryCast(Form, LoginFormNETCon)
-        If Login Is Nothing Then Return False
-        Login.ConnectionList.SelectedValue = Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections(ConnectionName)
-        Login.TextBoxUserName.Text = "ALICE"
-        Login.TextBoxClient.Text = "100"
-        Login.TextBoxLanguage.Text = "EN"
-        Login.TextBoxPassword.Text = "Welcome1"
-        Login.OK.PerformClick()
-        Return True
-    End Function
 
     Private Shared Function Run(Wb As Excel.Workbook, Selection As String) As Excel.Worksheet
         Dim Data As Excel.Worksheet = Wb.Worksheets("Data")

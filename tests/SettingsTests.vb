@@ -50,13 +50,6 @@ Public Class SettingsTests
         Return Main
     End Function
 
-    ''' <summary>As a user types into a box and tabs on: focus, text, focus leaves (validation and binding).</summary>
-    Private Shared Sub Type(Box As Control, Text As String)
-        Box.Select()
-        Box.Text = Text
-        Box.FindForm().SelectNextControl(Box, True, True, True, True)
-    End Sub
-
     ''' <summary>As a user clicks a button, radio or switch (which takes the focus).</summary>
     Private Shared Sub Click(Target As Control)
         Target.Select()

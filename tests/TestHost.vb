@@ -112,6 +112,37 @@ Public Module TestHost
         Return messages
     End Function
 
+    Public Const SapConnection = "Tests"
+
+    ''' <summary>Starts the add-in and gives it a connection to the SAP stand-in (in the test run's settings folder).</summary>
+    Public Sub UseSapConnection()
+        OnUiThread(AddressOf Host.Program.Start)
+        Dim Connections = ExcelAddIn1.Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections
+        If Not Connections.ContainsKey(SapConnection) Then
+            Connections.Add(SapConnection, New ExcelAddIn1.Connection With {.Name = SapConnection, .Host = "sapdev", .SystemNumber = "00"})
+        End If
+    End Sub
+
+    ''' <summary>Answers LoginFormNETCon with a valid logon on the test connection.</summary>
+    Public Function LogOn(Form As Form) As Boolean
+        Dim Login = TryCast(Form, ExcelAddIn1.LoginFormNETCon)
+        If Login Is Nothing Then Return False
+        Login.ConnectionList.SelectedValue = ExcelAddIn1.Globals.ThisAddIn.SAPDestinationConfigurationNETCon.Connections(SapConnection)
+        Login.TextBoxUserName.Text = "ALICE"
+        Login.TextBoxClient.Text = "100"
+        Login.TextBoxLanguage.Text = "EN"
+        Login.TextBoxPassword.Text = "Welcome1"
+        Login.OK.PerformClick()
+        Return True
+    End Function
+
+    ''' <summary>As a user types into a box and tabs on: focus, text, focus leaves (validation, binding).</summary>
+    Public Sub Type(Box As Control, Text As String)
+        Box.Select()
+        Box.Text = Text
+        Box.FindForm().SelectNextControl(Box, True, True, True, True)
+    End Sub
+
     ''' <summary>The message of a MessageBox/MsgBox form, Nothing for any other form.</summary>
     Public Function MessageText(form As Form) As String
         Dim field = form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
