@@ -38,12 +38,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Set
         End Property
 
-        Public ReadOnly Property Parent As Workbook
-            Get
-                Return Book
-            End Get
-        End Property
-
         ''' <summary>1-based position in the workbook.</summary>
         Public ReadOnly Property Index As Integer
             Get
