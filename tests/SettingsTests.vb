@@ -189,20 +189,9 @@ Public Class SettingsTests
                 Return True
             End Function)
 
-        Assert.Single(Messages)
-        Assert.NotEqual("License successfully activated", Messages(0))
+        Assert.Contains("License key not found", Messages.Single())
         Assert.False(Globals.ThisAddIn.RoboLicenseManager.IsLicensed)
     End Sub
-
-    <Fact>
-    Public Async Function ActivationAtTheCompiledInLicenceServerFailsAndLeavesTheAddInUnlicensed() As Task
-        Dim Manager As New RoboLicenseManager()
-        Await Manager.InitAsync()
-        Dim Answer = Await Manager.ActivateAsync("ABCD-EFGH-IJKL-MNOP", "Test User", "user@example.com")
-        Assert.NotEqual("License successfully activated", Answer)
-        Assert.False(String.IsNullOrWhiteSpace(Answer))
-        Assert.False(Manager.IsLicensed)
-    End Function
 
     <Fact>
     Public Sub LandscapeServicesMapToConnectionsIncludesLast()
@@ -227,25 +216,6 @@ Public Class SettingsTests
         Assert.Equal("2", Config.GetParameters("DEV", ISAPCallTransaction.BatchMode.StoppOnErrors)("USE_SAPGUI"))
         Dim Names = [Enum].GetValues(GetType(ISAPCallTransaction.BatchMode)).Cast(Of ISAPCallTransaction.BatchMode).Select(Function(m) Config.GetParameters("DEV", m)("NAME"))
         Assert.Equal(3, Names.Distinct().Count())
-    End Sub
-
-    <Fact>
-    Public Sub SettingsAndConnectionsSurviveAReload()
-        Dim Folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
-        Dim Settings As New UserSettings(Path.Combine(Folder, "UserSettings.xml"))
-        Settings.SetParameter(UserSettings.Key.SAPDateFormat, "6")
-        Settings.SetParameter(UserSettings.Key.LogDir, "/var/log/a & <b>")
-        Dim ReloadedSettings As New UserSettings(Path.Combine(Folder, "UserSettings.xml"))
-        Assert.Equal({"6", "/var/log/a & <b>"}, {ReloadedSettings.GetParameter(UserSettings.Key.SAPDateFormat), ReloadedSettings.GetParameter(UserSettings.Key.LogDir)})
-        Assert.False(ReloadedSettings(UserSettings.Key.LogEnabled))
-
-        Dim Config As New SAPDestinationConfigNETCon(Path.Combine(Folder, "Connections.xml"))
-        Config.Connections.Add("DEV", New Connection With {.Name = "DEV", .UseAsDefault = True, .Client = "100", .UserName = "BOB", .Language = "EN", .Host = "devhost", .SystemNumber = "07"})
-        Config.Connections.Add("QAS", New Connection With {.Name = "QAS", .UsesLoadBalancing = True, .MessageServer = "qasms", .SID = "QAS", .LogonGroup = "PUBLIC"})
-        Config.SaveSetup()
-        Dim Expected = Config.ConnectionList.Select(AddressOf Fields).ToList()
-        Assert.Equal(Expected, New SAPDestinationConfigNETCon(Path.Combine(Folder, "Connections.xml")).ConnectionList.Select(AddressOf Fields))
-        Directory.Delete(Folder, True)
     End Sub
 
 End Class

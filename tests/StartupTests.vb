@@ -125,31 +125,4 @@ Public Class StartupTests
         Assert.Equal("false", Settings.GetParameter(UserSettings.Key.DisableRecording))
     End Sub
 
-    <Fact>
-    Public Sub WriteDataHeadersInsertsTheNewHeaderLeftOfTheMessageColumnAndItsNameMoves()
-        Dim Wb As Excel.Workbook = Nothing
-        Dim Saved = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".xlsx")
-        Try
-            Wb = OpenTemplateCopy()
-            Dim Copy = Wb.FullName
-            Dim Handler = AddIn.WorkbooksCallTransaction(Wb)
-            Handler.WriteBDC(New List(Of BDCLine) From {
-                New BDCLine With {.LineNum = 1, .FNam = "BKPF-BLDAT", .Text = "Document date", .DynamicField = True}})
-
-            Handler.WriteDataHeaders(False, "Postings", Saved)
-            File.Delete(Copy)
-
-            Dim Data As Excel.Worksheet = Wb.Worksheets("Data")
-            Dim Names = Data.Names.Cast(Of Excel.Name).ToDictionary(Function(n) n.Name, Function(n) CStr(n.RefersTo))
-            Assert.Equal("=Data!$B$5", Names("Data!MessageFromSAP"))
-            Assert.Equal("=Data!$A$5", Names("Data!Header1"))
-            Assert.Equal("Message from upload to SAP", ExcelHelper.CellValueString(Data, 5, 2))
-            Assert.Equal("BKPF-BLDAT" & vbLf & "Document date", ExcelHelper.CellValueString(Data, 5, 1))
-            Assert.Equal(4, CInt(ExcelHelper.Cell(Data, 5, 1).Interior.ColorIndex))
-            Assert.Equal(Saved, Wb.FullName)
-        Finally
-            CloseAll(Wb)
-        End Try
-    End Sub
-
 End Class

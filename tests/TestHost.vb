@@ -26,10 +26,15 @@ Public Module TestHost
 
     Private UiThread As Control
 
+    ''' <summary>The licence server stand-in, started before the add-in, which finds it through ROBO_LICENSE_SERVER.</summary>
+    Private ReadOnly LicenseServer As New LicenseServer.LicenseServerHost()
+
     ''' <summary>Runs work on one thread with a message loop, as the host's UI thread runs the add-in (xunit moves tests
     ''' between pool threads, and WinForms dialogs, timers and background-work completions belong to one thread).</summary>
     Public Function OnUiThread(Of T)(work As Func(Of T)) As T
         If UiThread Is Nothing Then
+            LicenseServer.Start()
+            Environment.SetEnvironmentVariable("ROBO_LICENSE_SERVER", LicenseServer.Url)
             Dim Ready As New Threading.ManualResetEvent(False)
             Dim Thread As New Threading.Thread(Sub()
                                                    UiThread = New Control()
@@ -58,10 +63,6 @@ Public Module TestHost
     Public Function ClickRibbon(controlName As String, Optional handler As Func(Of Form, Boolean) = Nothing) As List(Of String)
         Dim control = Ribbon.Tabs.SelectMany(Function(t) t.Groups).SelectMany(Function(g) g.Items).Single(Function(c) c.Name = controlName)
         Return Answer(AddressOf control.PerformClick, handler)
-    End Function
-
-    Public Function Click(controlName As String, Optional handler As Func(Of Form, Boolean) = Nothing) As List(Of String)
-        Return ClickRibbon(controlName, handler)
     End Function
 
     ''' <summary>Runs the action on this thread while a timer hands each dialog it opens to handler (True = dealt with

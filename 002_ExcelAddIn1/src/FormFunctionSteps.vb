@@ -1,11 +1,13 @@
 ''' <summary>
-''' Edits the step list of an RFC workbook in a grid over FunctionStepLine's table: rows can be
+''' Edits the step list of an RFC workbook in a grid over copies of its steps: rows can be
 ''' changed, added and deleted. Save hands the edited list back through FunctionStepsList and
 ''' ChangesAccepted; Cancel (or closing the form) drops the edits.
 ''' </summary>
 Public Class FormFunctionSteps
 
-    Private StepTable As DataTable
+    ' Through a BindingList, as FormBDCTable and FormMessageTable bind: Mono's grid fails on new and deleted rows of a
+    ' DataTable.
+    Private Steps As System.ComponentModel.BindingList(Of FunctionStepLine)
 
     Public Property ChangesAccepted As Boolean
 
@@ -14,11 +16,11 @@ Public Class FormFunctionSteps
     Public Sub New(ByVal FunctionStepsList As List(Of FunctionStepLine))
         InitializeComponent()
         Me.FunctionStepsList = FunctionStepsList
-        StepTable = FunctionStepLine.FunctionStepListToDataTable(FunctionStepsList)
+        Steps = New System.ComponentModel.BindingList(Of FunctionStepLine)(FunctionStepsList.Select(Function(s) CType(s.Clone(), FunctionStepLine)).ToList())
     End Sub
 
     Private Sub FormFunctionSteps_Load(sender As Object, e As EventArgs) Handles Me.Load
-        DataGridView1.DataSource = StepTable
+        DataGridView1.DataSource = Steps
         ' Sets the Excel pointer back to default once the grid is filled.
         Globals.ThisAddIn.Application.Cursor = Microsoft.Office.Interop.Excel.XlMousePointer.xlDefault
     End Sub
@@ -26,8 +28,8 @@ Public Class FormFunctionSteps
     Private Sub ButtonSave_Click(sender As Object, e As EventArgs) Handles ButtonSave.Click
         ' The cell and row being edited are committed first, so the last edit is not lost.
         DataGridView1.EndEdit()
-        BindingContext(StepTable).EndCurrentEdit()
-        FunctionStepsList = FunctionStepLine.FunctionStepDataTableToList(StepTable)
+        BindingContext(Steps).EndCurrentEdit()
+        FunctionStepsList = Steps.ToList()
         ChangesAccepted = True
         Me.Close()
     End Sub

@@ -338,6 +338,7 @@ Public Class FormSetup
                 RadPageViewSetup.SelectedPage = RadPageViewPageConnections
                 Exit Sub
             End If
+            Me.Close()
         Else
             Me.Close()
         End If

@@ -308,7 +308,7 @@ Public Class RoboLicenseManager
     End Function
 
     Public Async Function InitAsync() As Task Implements IRoboLicenseManager.InitAsync
-        Dim url = "https://lic.example/api"
+        Dim url = If(Environment.GetEnvironmentVariable("ROBO_LICENSE_SERVER"), "https://lic.example/api")
         Dim vendorGuid = "YOUR-VENDOR-GUID"
         Dim productGuid = "YOUR-PRODUCT-GUID"
         ' Client stays Nothing until this runs, and every other member uses it, so InitAsync must

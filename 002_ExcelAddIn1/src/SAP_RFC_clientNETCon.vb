@@ -236,8 +236,6 @@ Public Class SAP_RFC_clientNETCon
                 result.Result = FunctionStepList
                 result.ExceptionText = "RFC not executed. Stopped on row " & FunctionStepList.Count
             End If
-            result.Result = FunctionStepList
-            result.ExceptionRaised = False
 
 
         Catch ex As Exception

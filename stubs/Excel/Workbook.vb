@@ -216,7 +216,8 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Book.NameList.Where(Function(n) Scope Is Nothing OrElse n.Scope Is Scope).ToList().GetEnumerator()
+            ' Sorted by name, case-insensitive, as Excel lists them.
+            Return Book.NameList.Where(Function(n) Scope Is Nothing OrElse n.Scope Is Scope).OrderBy(Function(n) n.Name, StringComparer.OrdinalIgnoreCase).ToList().GetEnumerator()
         End Function
 
     End Class

@@ -21,13 +21,16 @@ Public Class LicenseServerHost
     End Property
 
     ''' <summary>
-    ''' Takes a free port and serves requests on a background thread until Stop.
+    ''' Takes the given port (0: a free one) and serves requests on a background thread until Stop.
     ''' </summary>
-    Public Sub Start()
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        _Port = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
+    Public Sub Start(Optional port As Integer = 0)
+        If port = 0 Then
+            Dim probe As New TcpListener(IPAddress.Loopback, 0)
+            probe.Start()
+            port = CType(probe.LocalEndpoint, IPEndPoint).Port
+            probe.Stop()
+        End If
+        _Port = port
         _listener = New HttpListener()
         _listener.Prefixes.Add(Url)
         _listener.Start()
