@@ -229,28 +229,40 @@ Public Class CallTransactionTests
                                   End Function)
     End Sub
 
+    ''' <summary>Ticks or clears the check box of the BDC line named FNam as the user does, with the space key.</summary>
+    Private Shared Sub Tick(F As FormBDCTable, FNam As String, Column As String)
+        F.DataGridView1.CurrentCell = F.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, BDCLine).FNam = FNam).Cells(Column)
+        GetType(DataGridView).GetMethod("ProcessSpaceKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.DataGridView1, {Keys.Space})
+    End Sub
+
     <Fact>
     Public Sub EditRecordingRewritesBDCAndHeaderColumns()
         Dim Wb = OpenUploadWorkbook()
         Dim KETDAT = Line(Wb, "RV45A-KETDAT").LineNum
         Edit(Of FormBDCTable)("ButtonEditRecording", Sub(F)
-                          EditLine(F, "VBAK-SPART", "Skip", True)
-                          EditLine(F, "VBAK-VTWEG", "FixedValue", True)
+                          ' Skip clears the fixed value ticked before it.
+                          Tick(F, "VBAK-VTWEG", "FixedValue")
+                          Tick(F, "VBAK-VTWEG", "Skip")
+                          Assert.False(CBool(F.DataGridView1.CurrentRow.Cells("FixedValue").Value))
+                          Tick(F, "VBKD-BSTKD", "SkipIfEmpty")
                           EditLine(F, "VBKD-BSTDK", "CopyFromLineNumber", CStr(KETDAT))
-                          EditLine(F, "VBKD-BSTKD", "SkipIfEmpty", True)
                       End Sub)
-        Assert.Equal({True, True, True}, {Line(Wb, "VBAK-SPART").Skip, Line(Wb, "VBAK-VTWEG").FixedValue, Line(Wb, "VBKD-BSTKD").SkipIfEmpty})
+        Assert.Equal({True, False, True}, {Line(Wb, "VBAK-VTWEG").Skip, Line(Wb, "VBAK-VTWEG").FixedValue, Line(Wb, "VBKD-BSTKD").SkipIfEmpty})
         Assert.Equal(CStr(KETDAT), Line(Wb, "VBKD-BSTDK").CopyFromLineNumber)
-        ' Skipped, fixed and copying lines lose their columns; the others keep theirs.
-        Assert.Equal({True, True, True}, {Header(Wb, "VBAK-SPART") Is Nothing, Header(Wb, "VBAK-VTWEG") Is Nothing, Header(Wb, "VBKD-BSTDK") Is Nothing})
-        Dim Data = CType(Wb.Worksheets("Data"), Excel.Worksheet)
-        Assert.Equal(8, Data.Range("MessageFromSAP").Column)
-        Assert.Equal("RV45A-KETDAT" & vbLf & "Req. Deliv. Date", Header(Wb, "RV45A-KETDAT").Value)
+        ' Skipped and copying lines lose their columns.
+        Assert.Equal({True, True}, {Header(Wb, "VBAK-VTWEG") Is Nothing, Header(Wb, "VBKD-BSTDK") Is Nothing})
 
-        ' A line taken back into the upload gets its column again, left of the message column.
-        Edit(Of FormBDCTable)("ButtonEditRecording", Sub(F) EditLine(F, "VBAK-SPART", "Skip", False))
-        Assert.Equal({8, 9}, {Header(Wb, "VBAK-SPART").Column, Data.Range("MessageFromSAP").Column})
-        Assert.Equal(4, CInt(Header(Wb, "VBAK-SPART").Interior.ColorIndex))
+        ' Fixed values lose their columns, and a line taken back into the upload gets its column again, after the others.
+        Edit(Of FormBDCTable)("ButtonEditRecording", Sub(F)
+                          Tick(F, "VBAK-AUART", "FixedValue")
+                          Tick(F, "VBAK-VKORG", "FixedValue")
+                          Tick(F, "VBAK-VTWEG", "Skip")
+                      End Sub)
+        Dim Fields = {"VBAK-SPART", "KUAGV-KUNNR", "VBKD-BSTKD", "RV45A-KETDAT", "RV45A-MABNR(01)", "RV45A-KWMENG(01)", "VBAK-VTWEG"}
+        Assert.Equal(Fields.Select(Function(f, i) f & " " & (i + 1)), Fields.Select(Function(f) f & " " & Header(Wb, f).Column))
+        Assert.Equal(Fields.Length + 1, CType(Wb.Worksheets("Data"), Excel.Worksheet).Range("MessageFromSAP").Column)
+        Assert.Equal("VBAK-VTWEG" & vbLf & Line(Wb, "VBAK-VTWEG").Text, Header(Wb, "VBAK-VTWEG").Value)
+        Assert.Equal(4, CInt(Header(Wb, "VBAK-VTWEG").Interior.ColorIndex))
         Wb.Close()
     End Sub
 

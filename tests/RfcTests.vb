@@ -98,29 +98,43 @@ Public Class RfcTests
     End Sub
 
     <Fact>
-    Public Sub J14_EditSavesTheStepGridToTheStepSheetAndCancelDropsIt()
-        Dim Wb = OpenRfcWorkbook(Steps(OrderSteps))
+    Public Sub J14_EditAddsAndDeletesStepsThatTheNextUploadRunsAndCancelDropsEdits()
+        ' The order steps without the last one, the result message, which is added in the editor.
+        Dim Wb = OpenRfcWorkbook(Steps(OrderSteps.Take(OrderSteps.Length - 1)), {"100123", "PO-1", New Date(2025, 4, 1), "M-1", 2})
         Dim StepSheet As Excel.Worksheet = Wb.Worksheets("FunctionStepList")
         Dim Edit = Function(Button As String) New Func(Of Form, Boolean)(
             Function(Form)
                 Dim Editor = TryCast(Form, FormFunctionSteps)
                 If Editor Is Nothing Then Return False
-                Assert.Equal(OrderSteps.Length, Editor.DataGridView1.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
-                Editor.DataGridView1.Rows(2).Cells("Value").Value = "RE"
-                ' The last step is deleted as the Delete key does it on a selected row.
-                Editor.DataGridView1.ClearSelection()
-                Editor.DataGridView1.Rows(OrderSteps.Length - 1).Selected = True
-                GetType(DataGridView).GetMethod("ProcessDeleteKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Editor.DataGridView1, {Keys.Delete})
+                Dim Grid = Editor.DataGridView1
+                ' The new step is typed into the blank last row, cell by cell, and the user then clicks another row.
+                Dim Last = Grid.Rows.Count - 1
+                Assert.Equal(OrderSteps.Length - 1, Last)
+                For Each Entry In {"ActionType|GetValue", "Parameter|MESSAGE", "DataName|Result"}
+                    Grid.CurrentCell = Grid.Rows(Last).Cells(Entry.Split("|"c)(0))
+                    Grid.BeginEdit(True)
+                    Grid.EditingControl.Text = Entry.Split("|"c)(1)
+                Next
+                Grid.CurrentCell = Grid.Rows(0).Cells(0)
+                ' The order number's GetValue is deleted as the Delete key does it on a selected row.
+                Grid.ClearSelection()
+                Grid.Rows(OrderSteps.Length - 3).Selected = True
+                GetType(DataGridView).GetMethod("ProcessDeleteKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid, {Keys.Delete})
                 Return Press(Editor, Button)
             End Function)
         Try
             ClickRibbon("ButtonEditFunction", Edit("ButtonCancel"))
-            Assert.Equal(Steps(OrderSteps).Select(Function(s) s.Value), FunctionStepLine.FunctionStepDataTableToList(ExcelHelper.ReadTable(StepSheet)).Select(Function(s) s.Value))
+            Assert.Equal(OrderSteps.Length - 1, ExcelHelper.ReadTable(StepSheet).Rows.Count)
             ClickRibbon("ButtonEditFunction", Edit("ButtonSave"))
             Dim Saved = FunctionStepLine.FunctionStepDataTableToList(ExcelHelper.ReadTable(StepSheet))
-            Assert.Equal(OrderSteps.Take(OrderSteps.Length - 1).Select(Function(s) s.Split("|"c)(0)), Saved.Select(Function(s) s.ActionType))
-            Assert.Equal("RE", Saved(2).Value)
+            Dim Expected = OrderSteps.Where(Function(s, i) i <> OrderSteps.Length - 3)
+            Assert.Equal(Expected.Select(Function(s) s.Split("|"c)(0)), Saved.Select(Function(s) s.ActionType))
+            Assert.Equal({"MESSAGE", "Result"}, {Saved.Last.Parameter, Saved.Last.DataName})
             Assert.True(Saved(4).IsDataField AndAlso Saved(4).HeaderKey)
+
+            Dim Data = Run(Wb, "B6")
+            Assert.Matches("^Order \d+ for 100123 created with 1 items$", Column(Data, 6, "Result"))
+            Assert.Equal("", Column(Data, 6, "OrderNumber"))
         Finally
             Close(Wb)
         End Try
@@ -153,6 +167,18 @@ Public Class RfcTests
                          Column(Data, 6, "MessageFromSAP"))
             Assert.Equal(3, Colour(Data, 6))
             Assert.Equal("", Column(Data, 6, "OrderNumber"))
+        Finally
+            Close(Wb)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StepsThatNeverReachExecuteTurnTheMessageCellRed()
+        Dim Wb = OpenRfcWorkbook(Steps({"CreateFunction|Z_ORDER_CREATE", "AddExport|ORDER_TYPE", "AddValue||OR"}), {"100123"})
+        Try
+            Dim Data = Run(Wb, "B6")
+            Assert.Equal("RFC not executed. Stopped on row 3", Column(Data, 6, "MessageFromSAP"))
+            Assert.Equal(3, Colour(Data, 6))
         Finally
             Close(Wb)
         End Try

@@ -123,12 +123,14 @@ Public Class SettingsTests
                     Type(.TextBoxMessageServer, "qasms2")
                     Click(.ApplyConnectionsSettings)
                     Assert.False(.ApplyConnectionsSettings.Enabled)
+                    ' A change not applied is dropped when Cancel is answered Yes, and the dialog closes.
+                    Type(.TextBoxMessageServer, "qasms3")
                     Click(.RadButtonCancelConnection)
                 End With
                 Return True
             End Function)
 
-        Assert.Equal({"Do you wish to remove this connection item it will be premanently deleted?"}, Messages)
+        Assert.Equal({"Do you wish to remove this connection item it will be premanently deleted?", "Do you want cancel your changes."}, Messages)
         ' Switching the copy to load balancing blanks the host boxes, not the copy's own values; the logon ignores them.
         Assert.Equal({
             "Name=QAS balanced|UsesLoadBalancing=True|UseAsDefault=False|Client=200|UserName=|Language=DE|Host=|SystemNumber=|MessageServer=qasms2|SID=QAS|LogonGroup=PUBLIC",

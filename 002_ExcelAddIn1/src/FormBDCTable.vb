@@ -490,9 +490,9 @@ Public Class FormBDCTable
 
     Private CurrentCellDirtyTriggered As Boolean
 
-    ' Mono's grid commits a check box click at once and raises CellValueChanged, never CurrentCellDirtyStateChanged.
-    Private Sub DataGridView1_CheckBoxValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellValueChanged
-        If DataGridView1.CurrentCell IsNot Nothing AndAlso DataGridView1.CurrentCell.RowIndex = e.RowIndex AndAlso DataGridView1.CurrentCell.ColumnIndex = e.ColumnIndex AndAlso {"Skip", "SkipIfEmpty", "FixedValue"}.Contains(DataGridView1.Columns(e.ColumnIndex).Name) Then DataGridView1_CurrentCellDirtyStateChanged(sender, e)
+    ' Mono's grid raises no CurrentCellDirtyStateChanged for a check box click; CellContentClick comes at that point.
+    Private Sub DataGridView1_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
+        If {"Skip", "SkipIfEmpty", "FixedValue"}.Contains(DataGridView1.Columns(e.ColumnIndex).Name) Then DataGridView1_CurrentCellDirtyStateChanged(sender, e)
     End Sub
 
     Private Sub DataGridView1_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles DataGridView1.CurrentCellDirtyStateChanged
