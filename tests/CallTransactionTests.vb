@@ -150,6 +150,7 @@ Public Class CallTransactionTests
         Assert.Equal("VA01", Info.Range("Transaction").Value)
         Assert.Equal(Excel.XlSheetVisibility.xlSheetHidden, CType(Wb.Worksheets("BDC"), Excel.Worksheet).Visible)
         Assert.True(Line(Wb, "VBKD-BSTKD").SkipIfEmpty)
+        Assert.Equal({"RV45A", "MABNR"}, {Line(Wb, "RV45A-MABNR(01)").Table, Line(Wb, "RV45A-MABNR(01)").Field})
         Assert.Equal("&1 &2 has been saved", ExcelHelper.ReadTable(CType(Wb.Worksheets("Messages"), Excel.Worksheet)).Rows(0)("Text"))
         Wb.Close()
     End Sub
