@@ -76,6 +76,10 @@ Public Class SettingsTests
                 If TypeOf Form Is SapServicesPicker Then
                     Dim Picker = CType(Form, SapServicesPicker)
                     Assert.False(Picker.OK.Enabled)
+                    ' OK follows the selection: with none left it is off again.
+                    Picker.Connections.SelectedIndex = 0
+                    Picker.Connections.SelectedIndex = -1
+                    Assert.False(Picker.OK.Enabled)
                     Picker.Connections.SelectedIndex = Picker.Connections.FindStringExact(Pick)
                     Picker.OK.PerformClick()
                     Return True
@@ -123,6 +127,12 @@ Public Class SettingsTests
                     Type(.TextBoxMessageServer, "qasms2")
                     Click(.ApplyConnectionsSettings)
                     Assert.False(.ApplyConnectionsSettings.Enabled)
+                    ' Two copies share the name "New connection": deleting another connection saves nothing and says why.
+                    Click(.CopyConnection)
+                    Click(.CopyConnection)
+                    .ConnectionList.SelectedIndex = .ConnectionList.FindStringExact("DEV")
+                    Click(.DeleteConnection)
+                    Assert.Equal({"QAS balanced", "DEV", "TST"}, New SAPDestinationConfigNETCon(Globals.ThisAddIn.ConnectionFileName).Connections.Keys)
                     ' A change not applied is dropped when Cancel is answered Yes, and the dialog closes.
                     Type(.TextBoxMessageServer, "qasms3")
                     Click(.RadButtonCancelConnection)
@@ -130,7 +140,8 @@ Public Class SettingsTests
                 Return True
             End Function)
 
-        Assert.Equal({"Do you wish to remove this connection item it will be premanently deleted?", "Do you want cancel your changes."}, Messages)
+        Assert.Equal({"Do you wish to remove this connection item it will be premanently deleted?", "Do you wish to remove this connection item it will be premanently deleted?",
+                      "Your chosen name for this connection has been used before, re-enter!" & vbLf & "New connection", "Do you want cancel your changes."}, Messages)
         ' Switching the copy to load balancing blanks the host boxes, not the copy's own values; the logon ignores them.
         Assert.Equal({
             "Name=QAS balanced|UsesLoadBalancing=True|UseAsDefault=False|Client=200|UserName=|Language=DE|Host=|SystemNumber=|MessageServer=qasms2|SID=QAS|LogonGroup=PUBLIC",

@@ -211,7 +211,7 @@ Public Class FormSetup
         If servicePicker.SapServicePickerFormState = SapServicePickerState.Apply Then
             ProcessNewConnection(servicePicker.SapServicePickerFormState, servicePicker)
         End If
-        servicePicker.Close()
+        servicePicker.Dispose()
 
         DetailsSection.Visible = True
         RadPanelConnectionDetails.Visible = True
@@ -307,14 +307,16 @@ Public Class FormSetup
         ConnectionList.DataSource = Connections
         ConnectionList.DisplayMember = "Name"
         ConnectionList.SelectedValue = c
+        CheckSave = True
     End Sub
     Private Sub DeleteConnection_Click(sender As Object, e As EventArgs) Handles DeleteConnection.Click
-        ' Delete saves the list immediately, without waiting for Apply.
+        ' Delete saves the list immediately, without waiting for Apply, unless two names clash; the
+        ' deletion then waits for Apply.
         Dim connectionToRemove As Connection = ConnectionList.SelectedItem.Value
         If connectionToRemove IsNot Nothing Then
             If MsgBox("Do you wish to remove this connection item it will be premanently deleted?", MsgBoxStyle.YesNo, "RoboTransact") = MsgBoxResult.Yes Then
                 Connections.Remove(connectionToRemove)
-                SaveConnections()
+                If Not SaveConnections() Then CheckSave = True
                 ConnectionList.DataSource = Nothing
                 ConnectionList.DataSource = Connections
                 ConnectionList.DisplayMember = "Name"
@@ -349,18 +351,21 @@ Public Class FormSetup
         'do revalidation on connections fields
         ValidateAllControlsTab1()
         If _checkSave = True Then
-            SaveConnections()
-            ApplyConnectionsSettings.Enabled = False
+            If SaveConnections() Then ApplyConnectionsSettings.Enabled = False
         End If
     End Sub
     ''' <summary>
-    ''' Names become dictionary keys, so a duplicate name makes Add throw. Because the dictionary is
-    ''' built completely before it is assigned, a throw leaves the stored configuration untouched.
-    ''' The name validator is what keeps names unique.
+    ''' Names become dictionary keys. The name validator checks only the connection shown, so a
+    ''' duplicate name found here is reported and nothing is saved (False); the stored
+    ''' configuration stays untouched.
     ''' </summary>
-    Private Sub SaveConnections()
+    Private Function SaveConnections() As Boolean
         Dim newConnections As New Dictionary(Of String, Connection)
         For Each c As Connection In Connections
+            If newConnections.ContainsKey(c.Name) Then
+                MsgBox("Your chosen name for this connection has been used before, re-enter!" & vbLf & c.Name, MsgBoxStyle.Exclamation, "RoboTransact")
+                Return False
+            End If
             newConnections.Add(c.Name, c)
         Next
         'add saved connection back into original config
@@ -368,7 +373,8 @@ Public Class FormSetup
         Globals.ThisAddIn.SAPDestinationConfigurationNETCon.SaveSetup()
         Globals.ThisAddIn.SAPDestinationConfigurationNETCon.ReloadSetup()
         _formInNewMode = False
-    End Sub
+        Return True
+    End Function
     Private Sub CheckBoxTrace_ValueChanged(sender As Object, e As EventArgs) Handles CheckBoxTrace.ValueChanged
         ' Written immediately on every change; Apply only writes the same value again.
         Globals.ThisAddIn.UserSettings.SetParameter(UserSettings.Key.LogEnabled, CheckBoxTrace.Value.ToString)

@@ -77,9 +77,14 @@ Public Class SapServices
                         sapSAP.LogonGroup = String.Empty
                         sapSAP.MessageServer = String.Empty
                         ' The server is read as host, colon, port. For example "host:3200" gives
-                        ' host "host" and system number "00", the last two characters.
-                        sapSAP.Host = service.server.Substring(0, service.server.IndexOf(":"))
-                        sapSAP.SystemNumber = Right(service.server, 2)
+                        ' host "host" and system number "00", the last two characters. A server
+                        ' without a port is taken as the host alone.
+                        If service.server.Contains(":") Then
+                            sapSAP.Host = service.server.Substring(0, service.server.IndexOf(":"))
+                            sapSAP.SystemNumber = Right(service.server, 2)
+                        Else
+                            sapSAP.Host = service.server
+                        End If
                     End If
                     If service.clientSpecified Then
                         ' The client is padded to three digits, so 1 becomes "001".
@@ -204,7 +209,7 @@ Public Class SapServicesPicker
     Private Sub Connections_SelectedIndexChanged(sender As Object, e As PositionChangedEventArgs) Handles Connections.SelectedIndexChanged
         Try
             If Not _loading Then
-                OK.Enabled = True ' enable ok button when selected index is changed and not loading
+                OK.Enabled = Connections.SelectedIndex >= 0 ' enable ok button when an item is selected and not loading
             End If
         Catch ex As Exception
 
