@@ -89,7 +89,7 @@ Public Class FormBDCTable1
 
             .TableElement.BorderTopWidth = 0.0
             .TableElement.BorderLeftWidth = 0.0
-            .TableElement.BorderTopWidth = 0.0
+            .TableElement.BorderBottomWidth = 0.0
             .TableElement.BorderRightWidth = 0.0
 
             ' Rows are added only through Insert, which assigns a LineNum, and removed only
@@ -282,26 +282,36 @@ Public Class FormBDCTable1
     End Sub
 
     ''' <summary>
+    ''' Made once from the first cell and header that turn bold, and shared by the cells after them.
+    ''' </summary>
+    Private BoldFont As Font
+    Private BoldHeaderFont As Font
+
+    ''' <summary>
     ''' The Description column is always bold. The value and copy-source cells are bold in rows with
     ''' "Use fixed value" ticked.
     ''' </summary>
     Private Sub DataGridView1_CellFormatting(sender As Object, e As Telerik.WinControls.UI.CellFormattingEventArgs) Handles DataGridView1.CellFormatting
         If e.CellElement.ColumnInfo.Name = "Text" Then
-            Dim font = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
-            e.CellElement.Font = font
+            If BoldFont Is Nothing Then BoldFont = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
+            e.CellElement.Font = BoldFont
         End If
 
         If e.CellElement.ColumnInfo.Name = "FVal" Then
             If CBool(e.CellElement.RowInfo.Cells("FixedValue").Value) = True Then
-                Dim font = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
-                e.CellElement.Font = font
+                If BoldFont Is Nothing Then BoldFont = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
+                e.CellElement.Font = BoldFont
+            Else
+                e.CellElement.ResetValue(VisualElement.FontProperty)
             End If
         End If
 
         If e.CellElement.ColumnInfo.Name = "CopyFromLineNumber" Then
             If CBool(e.CellElement.RowInfo.Cells("FixedValue").Value) = True Then
-                Dim font = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
-                e.CellElement.Font = font
+                If BoldFont Is Nothing Then BoldFont = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
+                e.CellElement.Font = BoldFont
+            Else
+                e.CellElement.ResetValue(VisualElement.FontProperty)
             End If
         End If
 
@@ -315,12 +325,12 @@ Public Class FormBDCTable1
             Dim headerElement = DirectCast(e.CellElement, Telerik.WinControls.UI.GridHeaderCellElement)
             headerElement.TextWrap = True
             If e.CellElement.ColumnInfo.Name = "Text" Or e.CellElement.ColumnInfo.Name = "FVal" Or e.CellElement.ColumnInfo.Name = "CopyFromLineNumber" Then
-                Dim font = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
-                e.CellElement.Font = font
+                If BoldHeaderFont Is Nothing Then BoldHeaderFont = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
+                e.CellElement.Font = BoldHeaderFont
             End If
             If e.CellElement.ColumnInfo.Name = "DynamicField" Or e.CellElement.ColumnInfo.Name = "Skip" Or e.CellElement.ColumnInfo.Name = "SkipIfEmpty" Or e.CellElement.ColumnInfo.Name = "HeaderKey" Or e.CellElement.ColumnInfo.Name = "LoopStart" Or e.CellElement.ColumnInfo.Name = "LoopEnd" Or e.CellElement.ColumnInfo.Name = "FixedValue" Then
-                Dim font = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
-                e.CellElement.Font = font
+                If BoldHeaderFont Is Nothing Then BoldHeaderFont = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
+                e.CellElement.Font = BoldHeaderFont
             End If
         End If
     End Sub
@@ -328,7 +338,7 @@ Public Class FormBDCTable1
     ''' <summary>
     ''' Any edit marks the form changed: OK becomes Save and Cancel is enabled.
     ''' </summary>
-    Private Sub DataGridView1_CellValueChanged(sender As Object, e As Telerik.WinControls.UI.GridViewCellEventArgs) Handles DataGridView1.CellValueChanged
+    Private Sub DataGridView1_CellValueChanged(sender As Object, e As Telerik.WinControls.UI.GridViewCellEventArgs)
         ' Detaches the subscription added in Load.
         RemoveHandler DataGridView1.CellValueChanged, AddressOf DataGridView1_CellValueChanged
         ButtonOK.Text = "Save"
@@ -401,14 +411,14 @@ Public Class FormBDCTable1
 
 
     ''' <summary>
-    ''' A tick is refused while any row already holds a loop start. The first accepted tick records
+    ''' A tick is refused while another row already holds a loop start. The first accepted tick records
     ''' the current row's Dynpro and sets _loopStartPressed.
     ''' </summary>
     Private Function ValidateStartLoop() As Boolean
-        ' Does a Loop Start already exist anywhere?
+        ' Does a Loop Start already exist on another row?
         For Each row As GridViewRowInfo In DataGridView1.Rows
             For Each cellinfo As GridViewCellInfo In row.Cells
-                If cellinfo.ColumnInfo.Name = "LoopStart" Then
+                If cellinfo.ColumnInfo.Name = "LoopStart" AndAlso row IsNot DataGridView1.CurrentRow Then
                     If DirectCast(cellinfo.Value, Boolean) = True Then
                         Me.ShowCellinError(DataGridView1.CurrentCell, False, "You have clicked a Loop Start on another row please check which entry is valid!")
                         Return False
@@ -432,7 +442,7 @@ Public Class FormBDCTable1
             ' Is a header selected as well?
             For Each row As GridViewRowInfo In DataGridView1.Rows
                 For Each cellinfo As GridViewCellInfo In row.Cells
-                    If cellinfo.ColumnInfo.Name = "HeaderText" Then
+                    If cellinfo.ColumnInfo.Name = "HeaderKey" Then
                         If CBool(cellinfo.Value) = True Then
                             Return True
                         End If
@@ -456,10 +466,10 @@ Public Class FormBDCTable1
     ''' Mirrors ValidateStartLoop for the loop end marker.
     ''' </summary>
     Private Function ValidateEndLoop() As Boolean
-        ' Does a Loop End already exist anywhere?
+        ' Does a Loop End already exist on another row?
         For Each row As GridViewRowInfo In DataGridView1.Rows
             For Each cellinfo As GridViewCellInfo In row.Cells
-                If cellinfo.ColumnInfo.Name = "LoopEnd" Then
+                If cellinfo.ColumnInfo.Name = "LoopEnd" AndAlso row IsNot DataGridView1.CurrentRow Then
                     If CBool(cellinfo.Value) = True Then
                         Me.ShowCellinError(DataGridView1.CurrentCell, False, "You have clicked a Loop End on another row please check which entry is valid!")
                         Return False
@@ -483,7 +493,7 @@ Public Class FormBDCTable1
             ' Is a header selected as well?
             For Each row As GridViewRowInfo In DataGridView1.Rows
                 For Each cellinfo As GridViewCellInfo In row.Cells
-                    If cellinfo.ColumnInfo.Name = "HeaderText" Then
+                    If cellinfo.ColumnInfo.Name = "HeaderKey" Then
                         If CBool(cellinfo.Value) = True Then
                             Return True
                         End If
@@ -576,7 +586,7 @@ Public Class FormBDCTable1
         DataGridView1.Columns("LoopStart").IsVisible = False
         DataGridView1.Columns("LoopEnd").IsVisible = False
 
-        If Not DataGridView1.CurrentCell Is Nothing Then DataGridView1.CurrentCell.Value = Nothing
+        If Not DataGridView1.CurrentCell Is Nothing Then DataGridView1.CurrentRow = Nothing
 
         For Each row As GridViewRowInfo In DataGridView1.Rows
             ' Each row whose DynBegin is "X" starts a new screen and flips the background, so
@@ -711,7 +721,7 @@ Public Class FormBDCTable1
         DataGridView1.Columns("LoopStart").IsVisible = True
         DataGridView1.Columns("LoopEnd").IsVisible = True
 
-        If Not DataGridView1.CurrentCell Is Nothing Then DataGridView1.CurrentCell.Value = Nothing
+        If Not DataGridView1.CurrentCell Is Nothing Then DataGridView1.CurrentRow = Nothing
 
         For Each row As GridViewRowInfo In DataGridView1.Rows
             ' Rows with no DynBegin value keep whatever visibility and colours they already had.
@@ -807,10 +817,10 @@ Public Class FormBDCTable1
     ''' </summary>
     Private Sub ButtonDelete_Click(sender As Object, e As EventArgs) Handles ButtonDelete.Click
         Dim selectedIndexes As New List(Of Integer)
-        ' Grid row indexes are used directly as BDCTable indexes, so this relies on the grid
-        ' listing BDCTable in its own order.
+        ' Each row's line is looked up in BDCTable, as after an insert the grid lists it ordered by
+        ' LineNum.
         For Each row As GridViewRowInfo In DataGridView1.SelectedRows
-            selectedIndexes.Add(row.Index)
+            selectedIndexes.Add(BDCTable.IndexOf(DirectCast(row.DataBoundItem, BDCLine)))
         Next
 
         selectedIndexes.Sort()
@@ -863,7 +873,7 @@ Public Class FormBDCTable1
 
     Private Sub DataGridView1_ValueChanged(sender As Object, e As EventArgs) Handles DataGridView1.ValueChanged
 
-        If DataGridView1.CurrentCell IsNot Nothing AndAlso DataGridView1.CurrentCell.Value Is Type.GetType("System.Boolean") Then
+        If DataGridView1.CurrentCell IsNot Nothing AndAlso TypeOf DataGridView1.CurrentCell.Value Is Boolean Then
             ' Preventing recursion due to DataGridView_CellEndEdit
             CurrentCellDirtyTriggered = True
 
@@ -881,7 +891,7 @@ Public Class FormBDCTable1
                     DataGridView1.CurrentCell.RowInfo.Cells("CopyFromLineNumber").Style.BackColor = DataGridView1.CurrentCell.BackColor
                     DataGridView1.CurrentCell.RowInfo.Cells("FVal").Style.BackColor = DataGridView1.CurrentCell.BackColor
 
-                    For Each cell As DataGridViewCell In DataGridView1.CurrentCell.RowInfo.Cells
+                    For Each cell As GridViewCellInfo In DataGridView1.CurrentCell.RowInfo.Cells
                         cell.Style.ForeColor = Color.Gray
                     Next
                 Else
@@ -904,7 +914,7 @@ Public Class FormBDCTable1
                         ' applied, matching ShowNormalTable.
                         If row.Index = DataGridView1.CurrentCell.RowInfo.Index Then
                             ' set the colour back in that row
-                            For Each cell As DataGridViewCell In row.Cells
+                            For Each cell As GridViewCellInfo In row.Cells
                                 cell.Style.ForeColor = CurrentDynamicColor
                             Next
                         End If

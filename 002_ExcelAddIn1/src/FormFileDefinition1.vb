@@ -9,8 +9,8 @@ Public Class FormFileDefinition1
     Public Property AcceptChanges As Boolean
 
     ''' <summary>
-    ''' FileDefinition must not be Nothing: Load writes to its Actions, and the resulting exception
-    ''' would be swallowed there, leaving the grid empty.
+    ''' FileDefinition must not be Nothing: Load reads its Actions, and the resulting exception
+    ''' would be reported there, leaving the grid empty.
     ''' </summary>
     Public Sub New(FileDefinition As FileDefinition)
 
@@ -30,15 +30,15 @@ Public Class FormFileDefinition1
 
     Private Sub FormFileDefinition1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            ' This must run before SetUpGrid, because binding reads FileDefinition.Actions. It
-            ' replaces that list, so any actions passed in are lost.
-            SetupTestData()
+            ' This must run before SetUpGrid, because binding reads FileDefinition.Actions. A
+            ' definition without actions gets an empty list, so new actions can be added.
+            If Me.FileDefinition.Actions Is Nothing Then Me.FileDefinition.Actions = New List(Of Action)
             SetUpGrid()
             ' Cleared only when both steps succeed. If either throws, _loading stays True and
             ' selection changes never call DataRules.
             _loading = False
         Catch ex As Exception
-
+            Globals.ThisAddIn.ErrorLog.ShowMessageBoxAndWriteToLog(ex.StackTrace, ErrorLog.MessageClass.ApplicationError, "Error setting up the actions grid. " & ex.Message)
         End Try
     End Sub
 
@@ -50,7 +50,7 @@ Public Class FormFileDefinition1
             .TableElement.BorderBoxStyle = Telerik.WinControls.BorderBoxStyle.FourBorders
             .TableElement.BorderTopWidth = 0
             .TableElement.BorderLeftWidth = 0
-            .TableElement.BorderTopWidth = 0
+            .TableElement.BorderBottomWidth = 0
             .TableElement.BorderRightWidth = 0
             .AllowAddNewRow = False
             .AllowColumnReorder = False
@@ -167,7 +167,7 @@ Public Class FormFileDefinition1
             col2.HeaderImage = My.Resources.icons8_Edit_16
             col2.AutoSizeMode = BestFitColumnMode.AllCells
             .Columns.Add(col2)
-            .DataSource = Me.FileDefinition.Actions.Any(Function(x) x.ExecutionSteps.Any(Function(y) y.ActionFieldId = 1))
+            .DataSource = Me.FileDefinition.Actions.SelectMany(Function(x) x.ExecutionSteps).ToList
         End With
 
 
@@ -186,12 +186,18 @@ Public Class FormFileDefinition1
         Actions.DataSource = Me.FileDefinition.Actions
     End Sub
 
+    ''' <summary>
+    ''' Made once from the first cell and header that turn bold, and shared by the cells after them.
+    ''' </summary>
+    Private BoldFont As Font
+    Private BoldHeaderFont As Font
+
     Private Sub DataGridView1_CellFormatting(ByVal sender As Object, ByVal e As Telerik.WinControls.UI.CellFormattingEventArgs) Handles Actions.CellFormatting
         ' This makes the data cells of these four columns bold. Header cells are handled in
         ' ViewCellFormatting.
         If e.CellElement.ColumnInfo.Name = "Name" Or e.CellElement.ColumnInfo.Name = "Description" Or e.CellElement.ColumnInfo.Name = "MenuText" Or e.CellElement.ColumnInfo.Name = "Active" Then
-            Dim headerFont As New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
-            e.CellElement.Font = headerFont
+            If BoldFont Is Nothing Then BoldFont = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
+            e.CellElement.Font = BoldFont
         End If
     End Sub
 
@@ -200,8 +206,8 @@ Public Class FormFileDefinition1
             ' The header text wraps within the 74-pixel header row rather than being clipped.
             e.CellElement.TextWrap = True
             If e.CellElement.ColumnInfo.Name = "Name" Or e.CellElement.ColumnInfo.Name = "Description" Or e.CellElement.ColumnInfo.Name = "MenuText" Or e.CellElement.ColumnInfo.Name = "Active" Then
-                Dim headerFont As New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
-                e.CellElement.Font = headerFont
+                If BoldHeaderFont Is Nothing Then BoldHeaderFont = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
+                e.CellElement.Font = BoldHeaderFont
             End If
         End If
     End Sub
@@ -221,7 +227,11 @@ Public Class FormFileDefinition1
             ' NewAction is discarded.
             If frmNewAction.CheckSave Then
                 Me.FileDefinition.Actions.Add(frmNewAction.NewAction)
+                ' A plain list sends no change notice, so the grid is rebound to show the new action.
+                Actions.DataSource = Nothing
+                Actions.DataSource = Me.FileDefinition.Actions
             End If
+            frmNewAction.Dispose()
 
         Catch ex As Exception
 
@@ -244,6 +254,7 @@ Public Class FormFileDefinition1
     Private Sub ActionSteps_Click(sender As Object, e As EventArgs) Handles ActionSteps.Click
         Dim frm = New ActionStepWizard
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub Authorizations_Click(sender As Object, e As EventArgs) Handles Authorizations.Click
@@ -257,14 +268,14 @@ Public Class FormFileDefinition1
     ''' </summary>
     Private Sub DataRules(state As Boolean)
         If state Then
-            Addrow.Enabled = True
+            CommandBarButton1.Enabled = True
             DeleteRow.Enabled = True
             MoveUp.Enabled = True
             MoveDown.Enabled = True
             ActionSteps.Enabled = False
             Authorizations.Enabled = False
         Else
-            Addrow.Enabled = False
+            CommandBarButton1.Enabled = False
             DeleteRow.Enabled = True
             MoveUp.Enabled = True
             MoveDown.Enabled = True

@@ -40,7 +40,7 @@ Public Class FormMessageTable1
         AddHandler DataGridView1.CellValueChanged, AddressOf DataGridView1_CellValueChanged
     End Sub
 
-    Private Sub DataGridView1_CellValueChanged(sender As Object, e As GridViewCellEventArgs) Handles DataGridView1.CellValueChanged
+    Private Sub DataGridView1_CellValueChanged(sender As Object, e As GridViewCellEventArgs)
         ' The handler is detached while sibling rows are written, so those writes do not re-enter
         ' it. Finally reattaches it even when a write throws; the empty Catch ignores the failure
         ' and leaves the remaining rows as they were.
@@ -102,7 +102,7 @@ Public Class FormMessageTable1
     Private Sub DataGridView1_ValueChanged(sender As Object, e As EventArgs) Handles DataGridView1.ValueChanged
         'when clicking on a checkobx, the value changes instantly without needing to leave focus on the cell
         If CurrentCellDirtyTriggered = False Then
-            If DataGridView1.CurrentCell.Value Is System.Type.GetType("System.Boolean") Then
+            If TypeOf DataGridView1.CurrentCell.Value Is Boolean Then
                 ' The flag stops EndEdit from re-entering this handler through a nested
                 ' ValueChanged.
                 CurrentCellDirtyTriggered = True
@@ -124,10 +124,16 @@ Public Class FormMessageTable1
         End If
     End Sub
 
+    ''' <summary>
+    ''' Made once from the first cell and header that turn bold, and shared by the cells after them.
+    ''' </summary>
+    Private BoldFont As Font
+    Private BoldHeaderFont As Font
+
     Private Sub DataGridView1_CellFormatting(sender As Object, e As CellFormattingEventArgs) Handles DataGridView1.CellFormatting
         If e.CellElement.ColumnInfo.Name = "Text" Or e.CellElement.ColumnInfo.Name = "AlternativeText" Then
-            Dim myFont As Font = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
-            e.CellElement.Font = myFont
+            If BoldFont Is Nothing Then BoldFont = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
+            e.CellElement.Font = BoldFont
         End If
     End Sub
 
@@ -136,12 +142,12 @@ Public Class FormMessageTable1
         If TypeOf (e.CellElement) Is GridHeaderCellElement Then
             e.CellElement.TextWrap = True
             If e.CellElement.ColumnInfo.Name = "Text" Or e.CellElement.ColumnInfo.Name = "AlternativeText" Then
-                Dim myFont As Font = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
-                e.CellElement.Font = myFont
+                If BoldHeaderFont Is Nothing Then BoldHeaderFont = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
+                e.CellElement.Font = BoldHeaderFont
             End If
             If e.CellElement.ColumnInfo.Name = "IsSuccessMessage" Or e.CellElement.ColumnInfo.Name = "SupressMessage" Then
-                Dim myFont As Font = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
-                e.CellElement.Font = myFont
+                If BoldHeaderFont Is Nothing Then BoldHeaderFont = New Font(e.CellElement.Font.Name, e.CellElement.Font.Size, FontStyle.Bold)
+                e.CellElement.Font = BoldHeaderFont
             End If
 
 
@@ -344,6 +350,10 @@ Public Class FormMessageTable1
         ' the removed rows.
         Me.DataGridView1.DataSource = Nothing
         Me.DataGridView1.DataSource = Me.MessageTable
+        ' A deletion is a change to save, as an edit is.
+        ButtonOK.Text = "Save Changes"
+        ButtonCancel.Enabled = True
+        Status = StatusType.DataChanged
     End Sub
 
 End Class

@@ -71,6 +71,7 @@ Namespace Telerik.WinControls
         Inherits RadElement
 
         Public Shared ReadOnly BackColorProperty As New RadProperty("BackColor")
+        Public Shared ReadOnly FontProperty As New RadProperty("Font")
 
         Public Property BackColor As Color
         Public Property Font As Font

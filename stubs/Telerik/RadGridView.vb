@@ -175,6 +175,7 @@ Namespace Telerik.WinControls.UI
         Public Property Index As Integer
         Public Property IsVisible As Boolean = True
         Public Property ErrorText As String
+        Public Property DataBoundItem As Object
     End Class
 
     Public Class GridViewRowCollection
