@@ -155,6 +155,23 @@ Public Class CallTransactionTests
         Wb.Close()
     End Sub
 
+    <Fact>
+    Public Sub RecordWithoutTheNETConnectorSaysWhy()
+        UseSapStandIn()
+        Globals.ThisAddIn.UserSettings.SetParameter(UserSettings.Key.UseNETCon, "False")
+        Try
+            Dim Shown = ClickRibbon("ButtonRecord", Function(Form)
+                                                        If TypeOf Form IsNot FormInputTypes Then Return False
+                                                        CType(Form, FormInputTypes).TextBoxTransactionCode.Text = "VA01"
+                                                        CType(Form, FormInputTypes).OK.PerformClick()
+                                                        Return True
+                                                    End Function)
+            Assert.StartsWith("Recording needs the SAP .NET connector", Shown.Single())
+        Finally
+            Globals.ThisAddIn.UserSettings.SetParameter(UserSettings.Key.UseNETCon, "True")
+        End Try
+    End Sub
+
     <Theory>
     <InlineData("CheckBoxNormal", "N")>
     <InlineData("CheckBoxStopOnError", "E")>
@@ -247,6 +264,10 @@ Public Class CallTransactionTests
                           Assert.False(CBool(F.DataGridView1.CurrentRow.Cells("FixedValue").Value))
                           Tick(F, "VBKD-BSTKD", "SkipIfEmpty")
                           EditLine(F, "VBKD-BSTDK", "CopyFromLineNumber", CStr(KETDAT))
+                          ' The loop view hides the skipped line; the standard view shows it again.
+                          F.ButtonLoopTable.PerformClick()
+                          F.ButtonStandardTable.PerformClick()
+                          Assert.True(F.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, BDCLine).FNam = "VBAK-VTWEG").Visible)
                       End Sub)
         Assert.Equal({True, False, True}, {Line(Wb, "VBAK-VTWEG").Skip, Line(Wb, "VBAK-VTWEG").FixedValue, Line(Wb, "VBKD-BSTKD").SkipIfEmpty})
         Assert.Equal(CStr(KETDAT), Line(Wb, "VBKD-BSTDK").CopyFromLineNumber)
@@ -264,6 +285,15 @@ Public Class CallTransactionTests
         Assert.Equal(Fields.Length + 1, CType(Wb.Worksheets("Data"), Excel.Worksheet).Range("MessageFromSAP").Column)
         Assert.Equal("VBAK-VTWEG" & vbLf & Line(Wb, "VBAK-VTWEG").Text, Header(Wb, "VBAK-VTWEG").Value)
         Assert.Equal(4, CInt(Header(Wb, "VBAK-VTWEG").Interior.ColorIndex))
+
+        ' A line deleted in the full view alone is saved, and its column goes.
+        Edit(Of FormBDCTable)("ButtonEditRecording", Sub(F)
+                          F.ButtonFullTable.PerformClick()
+                          F.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) CType(r.DataBoundItem, BDCLine).FNam = "VBAK-SPART").Selected = True
+                          F.ButtonDelete.PerformClick()
+                      End Sub)
+        Assert.DoesNotContain("VBAK-SPART", BDCLine.BDCDataTableToList(ExcelHelper.ReadTable(CType(Wb.Worksheets("BDC"), Excel.Worksheet))).Select(Function(l) l.FNam))
+        Assert.Equal(Fields.Length, CType(Wb.Worksheets("Data"), Excel.Worksheet).Range("MessageFromSAP").Column)
         Wb.Close()
     End Sub
 

@@ -263,6 +263,9 @@ Public Class FormBDCTable
                 End Try
             Else
 
+                ' Another view may have hidden it.
+                line.Visible = True
+
                 'show only the importent columns for non technical users               
                 For Each cell As DataGridViewCell In line.Cells
                     cell.Style.BackColor = color
@@ -485,6 +488,13 @@ Public Class FormBDCTable
         Me.DataGridView1.DataSource = Nothing
 
         Call Me.DataBindGrid()
+        ' The new columns and rows take the full view again.
+        Call Me.ShowFullTable()
+
+        ' A deletion is a change to save, as an edit is.
+        Me.ButtonOK.Text = "Save Changes"
+        Me.ButtonCancel.Visible = True
+        Me.Status = StatusType.DataChanged
 
     End Sub
 

@@ -69,10 +69,12 @@ Public Class FormInputTypes
                         If loginForm.LoginAborted Then
                             ' An aborted login returns before the Finally below is reached, so the
                             ' dialog stays open for another try or Cancel.
+                            loginForm.Dispose()
                             Return
                         End If
 
                         Dim SAPDestination As SAP.Middleware.Connector.RfcDestination = SAP.Middleware.Connector.RfcDestinationManager.GetDestination(Globals.ThisAddIn.SAPDestinationConfigurationNETCon.GetParameters(loginForm.DestinationName, ISAPCallTransaction.BatchMode.ShowAllScreens))
+                        loginForm.Dispose()
                         sapRecording = New SAPRecordingNETCon(SAPDestination)
                     Catch ex As Exception
                         ' Connection failures are rethrown out of this handler. The logging block
@@ -82,6 +84,8 @@ Public Class FormInputTypes
                 End If
 
                 Try
+                    ' The .NET connector is the only one that records.
+                    If sapRecording Is Nothing Then Throw New Exception("Recording needs the SAP .NET connector: the setting UseNETCon is not TRUE")
 
                     Dim recRes As SAPRecordingResult = sapRecording.RunRecording(TextBoxTransactionCode.Text)
 
@@ -105,6 +109,7 @@ Public Class FormInputTypes
                             'activate sheet before it is hidden since we dont know if user wants it or not.
                             Globals.ThisAddIn.WorkbooksCallTransaction.Last.Key.Activate()
                         End If
+                        fb.Dispose()
 
                     End If
 
