@@ -175,6 +175,7 @@ Public Class FormMessageTable
             End If
 
         Catch ex As Exception
+            Globals.ThisAddIn.ErrorLog.ShowMessageBoxAndWriteToLog("FormMessageTable.DataGridView1_CellValueChanged", ErrorLog.MessageClass.ApplicationError, ex)
         Finally
             'Enable Eventhandler
             AddHandler DataGridView1.CellValueChanged, AddressOf DataGridView1_CellValueChanged
