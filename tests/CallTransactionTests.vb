@@ -294,6 +294,11 @@ Public Class CallTransactionTests
                       End Sub)
         Assert.DoesNotContain("VBAK-SPART", BDCLine.BDCDataTableToList(ExcelHelper.ReadTable(CType(Wb.Worksheets("BDC"), Excel.Worksheet))).Select(Function(l) l.FNam))
         Assert.Equal(Fields.Length, CType(Wb.Worksheets("Data"), Excel.Worksheet).Range("MessageFromSAP").Column)
+        ' A deleted message column comes back in column A, and a field taken back into the upload gets its column left of it.
+        Dim Data = CType(Wb.Worksheets("Data"), Excel.Worksheet)
+        Data.Range("MessageFromSAP").EntireColumn.Delete()
+        Edit(Of FormBDCTable)("ButtonEditRecording", Sub(F) Tick(F, "VBAK-AUART", "FixedValue"))
+        Assert.Equal({5, 1, 2}, {Header(Wb, "VBAK-AUART").Row, Header(Wb, "VBAK-AUART").Column, Data.Range("MessageFromSAP").Column})
         Wb.Close()
     End Sub
 
@@ -326,6 +331,17 @@ Public Class CallTransactionTests
         Dim Wb = OpenUploadWorkbook()
         Dim Books = App.Workbooks.Count
         Fill(Wb, 6, "VBAK-AUART", "OR")
+        ' Without the template file nothing is regenerated: the sheets and their data stay as they are.
+        Dim Template = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EasyUploadTemplate.xlsx")
+        File.Move(Template, Template & ".away")
+        Try
+            Assert.StartsWith("Cannot open EasyUploadTemplate.xlsx", ClickRibbon("ButtonRegen").First())
+        Finally
+            File.Move(Template & ".away", Template)
+        End Try
+        Assert.Equal({"Data", "BDC", "Info", "Messages"}, Wb.Worksheets.Cast(Of Excel.Worksheet).Select(Function(w) w.Name))
+        Assert.Equal("OR", Header(Wb, "VBAK-AUART").Offset(1, 0).Value)
+
         ClickRibbon("ButtonRegen", Dialogs(Description:="Orders again"))
         Dim Data = CType(Wb.Worksheets("Data"), Excel.Worksheet)
         Assert.Equal({"Data", "BDC", "Info", "Messages"}, Wb.Worksheets.Cast(Of Excel.Worksheet).Select(Function(w) w.Name))
@@ -364,7 +380,16 @@ Public Class CallTransactionTests
         Next
         Old.SaveAs(OldFile, Excel.XlFileFormat.xlExcel8)
         Old.Close()
-        App.Workbooks.Open(OldFile)
+        Old = App.Workbooks.Open(OldFile)
+
+        ' A flag cell that is not a boolean stops the conversion, and says where, before the old file is touched.
+        Dim Flag = ExcelHelper.Cell(CType(Old.Worksheets("BDC"), Excel.Worksheet), 5, 11)
+        Flag.Value = "no"
+        Assert.StartsWith("Error rading data from row 5.", ClickRibbon("ButtonConvert").Single())
+        Assert.True(File.Exists(OldFile))
+        Globals.ThisAddIn.WorkbooksCallTransaction.Last.Key.Close()
+        Flag.Value = False
+        Old.Activate()
 
         Dim Messages = ClickRibbon("ButtonConvert")
         Assert.Equal("Successfully converted Easy Upload template to new RoboTransact template." & vbLf & vbLf & "The old file is renamed to:" & vbLf & "ZZ_OLD_" & Name & ".xls", Messages.Single())
@@ -387,6 +412,22 @@ Public Class CallTransactionTests
     End Sub
 
     <Fact>
+    Public Sub ConvertReportsAFailure()
+        TestHost.OnUiThread(AddressOf Host.Program.Start)
+        ' An old workbook whose BDC sheet is empty: the old file is renamed, then writing the BDC lines fails.
+        Dim Old = App.Workbooks.Add()
+        CType(Old.Worksheets(1), Excel.Worksheet).Name = "Data"
+        Old.Worksheets.Add().Name = "BDC"
+        Old.SaveAs(Path.Combine(Folder, "Empty " & Guid.NewGuid().ToString("N") & ".xls"), Excel.XlFileFormat.xlExcel8)
+        Dim OldFile = Old.FullName
+        Old.Close()
+        Old = App.Workbooks.Open(OldFile)
+        Assert.DoesNotContain("Successfully", ClickRibbon("ButtonConvert").Single())
+        Globals.ThisAddIn.WorkbooksCallTransaction.Last.Key.Close()
+        Old.Close()
+    End Sub
+
+    <Fact>
     Public Sub UnlicensedUploadOfMoreThanThreeRowsSendsNothing()
         Dim Wb = OpenUploadWorkbook()
         For r = 6 To 9
@@ -396,6 +437,14 @@ Public Class CallTransactionTests
         Dim Shown = Upload(Wb, "6:9")
         Assert.StartsWith("This product is an unlicensed so it has limited functionality and will only import 3 rows at a time To SAP.", Shown.Single())
         Assert.All({6, 7, 8, 9}, Sub(r) Assert.Null(MessageCell(Wb, r).Value))
+        Wb.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UploadWithoutTheMessageColumnSaysSo()
+        Dim Wb = OpenUploadWorkbook()
+        CType(Wb.Worksheets("Data"), Excel.Worksheet).Range("MessageFromSAP").EntireColumn.Delete()
+        Assert.Equal("Not able to find the column for messages", Upload(Wb, "6:6").Single())
         Wb.Close()
     End Sub
 

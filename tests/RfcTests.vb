@@ -92,6 +92,11 @@ Public Class RfcTests
             Assert.Equal({"Order " & Number & " for 100123 created with 2 items", "", "Order " & (Number + 1) & " for 100200 created with 1 items"},
                          {6, 7, 8}.Select(Function(r) Column(Data, r, "Result")))
             Assert.Equal(CStr(Number + 1), Column(Data, 8, "OrderNumber"))
+
+            ' Without its message column the upload stops and says why.
+            Data.Range("MessageFromSAP").EntireColumn.Delete()
+            App.Selection = Data.Range("B6")
+            Assert.Equal({"Not able to find the column for messages"}, ClickRibbon("ButtonExecuteRFC", AddressOf LogOn))
         Finally
             Close(Wb)
         End Try

@@ -348,6 +348,7 @@ Partial Public Class CallTransactionWorkbookHandler
                     DataName = DataNames.Add("Data!MessageFromSAP", RangeMessageFromSAP)
 
                     ColumnIndex_MessageFromSAP = 1
+                    RowIndex_MessageFromSAP = RangeMessageFromSAP.Row
 
                     FirstColumnInSheet = RangeMessageFromSAP.Interior
                     FirstColumnInSheet.ColorIndex = 3 'Red
@@ -541,6 +542,7 @@ Partial Public Class CallTransactionWorkbookHandler
             ' selected.
             If Not Globals.ThisAddIn.RoboLicenseManager.IsLicensed And Selection.Rows.Count > 3 Then
                 MessageBox.Show("This product is an unlicensed so it has limited functionality and will only import 3 rows at a time To SAP. Please contact RoboTransact to renew or purchase your license to stop seeing this message and to restore the product's full functionality again.", "RoboTransact", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Utility.ReleaseComObject(Selection)
                 Return
             End If
         Catch ex As Exception
@@ -575,6 +577,7 @@ Partial Public Class CallTransactionWorkbookHandler
                 If F.LoginAborted Then
                     'Reset cursor to normal mode
                     App.Interactive = True
+                    Utility.ReleaseComObject(Selection)
                     Return
                 End If
 
@@ -931,17 +934,18 @@ Partial Public Class CallTransactionWorkbookHandler
                                     'Paste the loop in the
                                     Dim LenOfList As Integer = BDCList.Count
                                     ' The scan starts at index 1 and stops at the first LoopEnd
-                                    ' found. Each clone from ThisLoop is inserted at i, and i is
-                                    ' advanced by one per insert, so the LoopEnd line stays after
-                                    ' the block that was just added. Example: [0 header, 1
-                                    ' LoopStart, 2 field, 3 LoopEnd] with ThisLoop = [LoopStart,
-                                    ' field] becomes [header, LoopStart, field, LoopStart, field,
-                                    ' LoopEnd], one block per extra row of the same key.
+                                    ' found, or at the end of a list without one. Each clone from
+                                    ' ThisLoop is inserted at i, and i is advanced by one per
+                                    ' insert, so the LoopEnd line stays after the block that was
+                                    ' just added. Example: [0 header, 1 LoopStart, 2 field, 3
+                                    ' LoopEnd] with ThisLoop = [LoopStart, field] becomes [header,
+                                    ' LoopStart, field, LoopStart, field, LoopEnd], one block per
+                                    ' extra row of the same key.
                                     Dim i As Integer = 1
                                     While (i <= LenOfList)
                                         'Loop through bdclist finding loop end
                                         '-------------------------------------
-                                        If BDCList(i).LoopEnd Then
+                                        If i = LenOfList OrElse BDCList(i).LoopEnd Then
 
                                             'Found loop end, start copy original loop between loop start and loopend at LoopEnd position
                                             '---------------------------------------------------------------------------------------------
@@ -1064,6 +1068,8 @@ Partial Public Class CallTransactionWorkbookHandler
                 ReadBDC()
                 If Not ProgressForm.IsDisposed Then ProgressForm.Close()
             End Try
+        Else
+            Utility.ReleaseComObject(Selection)
         End If
 
     End Sub
@@ -1156,7 +1162,7 @@ Partial Public Class CallTransactionWorkbookHandler
 
         Try
             ' Alerts are suppressed so deleting the old sheet does not ask for confirmation. Any
-            ' failure is swallowed, and alerts are turned back on in Finally.
+            ' failure is shown and logged, and alerts are turned back on in Finally.
             App.DisplayAlerts = False
             OpenNew()
             ' The template opened just before is expected to be the last registered
@@ -1179,6 +1185,7 @@ Partial Public Class CallTransactionWorkbookHandler
                 RangeLastChangedBy.Value = My.User.Name
             End If
         Catch ex As Exception
+            ErrorLog.ShowMessageBoxAndWriteToLog(ex.StackTrace, ErrorLog.MessageClass.ApplicationError, "Error regenerating data sheet. " & ex.Message)
         Finally
             App.DisplayAlerts = True
         End Try
@@ -1210,10 +1217,11 @@ Partial Public Class CallTransactionWorkbookHandler
 
         Try
             ' The template is opened read-only from the add-in's base directory. A failure is
-            ' logged and shown, not thrown.
+            ' logged, shown and thrown, so callers do not go on with another workbook.
             Globals.ThisAddIn.Workbooks.Open(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, FILENAME_TEMPLATE), Type.Missing, True)
         Catch ex As Exception
             Globals.ThisAddIn.ErrorLog.ShowMessageBoxAndWriteToLog(ex.StackTrace, ErrorLog.MessageClass.FileError, "Cannot open " & FILENAME_TEMPLATE & " . " & ex.Message)
+            Throw ex
         End Try
 
     End Sub
@@ -1243,6 +1251,7 @@ Partial Public Class CallTransactionWorkbookHandler
             Utility.ReleaseComObject(WksData)
             Utility.ReleaseComObject(WksBDC)
             Utility.ReleaseComObject(WksInfo)
+            Utility.ReleaseComObject(WksMessages)
             Utility.ReleaseComObject(NamedRanges)
             Utility.ReleaseComObject(Worksheets)
             Utility.ReleaseComObject(Wb)

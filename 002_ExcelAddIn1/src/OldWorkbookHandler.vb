@@ -129,10 +129,10 @@ Partial Public Class OldWorkbookHandler
             Try
                 WksBDC.Visible = Excel.XlSheetVisibility.xlSheetVisible
                 WksBDC.Activate()
-                Throw New Exception("Error rading data from row " & RowIndex + 1 & " column " & DataTable.Columns(ColumnIndex).ColumnName & ". " & ex.Message)
             Catch
 
             End Try
+            Throw New Exception("Error rading data from row " & RowIndex & ". " & ex.Message)
         Finally
             objValues = Nothing
             Utility.ReleaseComObject(Columns)

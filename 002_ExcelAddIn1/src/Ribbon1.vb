@@ -26,6 +26,7 @@ Public Class Ribbon1
             wb = Globals.ThisAddIn.Application.ActiveWorkbook
             Globals.ThisAddIn.WorkbooksCallTransaction(wb).ShowEditBDCScreen()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Edit recording failed")
         Finally
             ReleaseComObject(wb)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
@@ -49,7 +50,10 @@ Public Class Ribbon1
     Private Sub ButtonRun_Click(sender As Object, e As RibbonControlEventArgs) Handles ButtonRun.Click
         Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlWait
         RunLicenseCheck()
-        If IsEditing() Then Exit Sub
+        If IsEditing() Then
+            Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
+            Exit Sub
+        End If
         Dim wb As Excel.Workbook = Nothing
         Try
             wb = Globals.ThisAddIn.Application.ActiveWorkbook
@@ -61,6 +65,7 @@ Public Class Ribbon1
                 Globals.ThisAddIn.WorkbooksCallTransaction(wb).RunSelection(ISAPCallTransaction.BatchMode.ShowAllScreens)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Upload failed")
         Finally
             ReleaseComObject(wb)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
@@ -87,6 +92,7 @@ Public Class Ribbon1
             wb = Globals.ThisAddIn.Application.ActiveWorkbook
             Globals.ThisAddIn.WorkbooksCallTransaction(wb).ShowEditMessageScreen()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Edit messages failed")
         Finally
             ReleaseComObject(wb)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
@@ -130,6 +136,7 @@ Public Class Ribbon1
             wb = Globals.ThisAddIn.Application.ActiveWorkbook
             Globals.ThisAddIn.WorkbooksRFC(wb).RunSelection()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "RFC call failed")
         Finally
             ReleaseComObject(wb)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
@@ -162,6 +169,7 @@ Public Class Ribbon1
             val.Close()
             MsgBox("Successfully converted Easy Upload template to new RoboTransact template." + vbLf + vbLf + "The old file is renamed to:" + vbLf + "ZZ_OLD_" + fileName)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Conversion failed")
         Finally
             ReleaseComObject(wb)
         End Try
