@@ -200,6 +200,36 @@ Public Class CallTransactionTests
     End Sub
 
     <Fact>
+    Public Sub UploadShowsAnErrorWhoseTextSapLacksAsFailed()
+        Dim Wb = OpenUploadWorkbook()
+        ' The stand-in's T100 has no German text for "Entry & does not exist".
+        Dim German = Function(Form As Form) As Boolean
+                         If TypeOf Form Is LoginFormNETCon Then CType(Form, LoginFormNETCon).TextBoxLanguage.Text = "D"
+                         Return Dialogs()(Form)
+                     End Function
+        Fill(Wb, 6, "VBAK-AUART", "XX", "VBAK-VKORG", "1000", "KUAGV-KUNNR", "100123", "RV45A-KETDAT", "01.04.2025")
+        Assert.Empty(Upload(Wb, "6:6", German))
+        Assert.Equal("No message found ", MessageCell(Wb, 6).Value)
+        Assert.Equal(3, CInt(MessageCell(Wb, 6).Interior.ColorIndex))
+        Wb.Close()
+    End Sub
+
+    <Fact>
+    Public Sub UploadStopsOnAMessagesSheetItCannotRead()
+        Dim Wb = OpenUploadWorkbook()
+        Dim Log = SAP.Middleware.Connector.SapSystem.Current.CallLog
+        Dim Logged = Log.Count
+        ' A note beside the Messages table: its column has no type in row 1.
+        Dim Sheet = CType(Wb.Worksheets("Messages"), Excel.Worksheet)
+        Sheet.Range("L3").Value = "Note"
+        Sheet.Range("L4").Value = "Ask Bob"
+        Fill(Wb, 6, "VBAK-AUART", "OR", "VBAK-VKORG", "1000", "KUAGV-KUNNR", "100123", "RV45A-KETDAT", "01.04.2025")
+        Assert.StartsWith("Error reading header and data types. ", Upload(Wb, "6:6", Dialogs()).Single())
+        Assert.Equal(Logged, Log.Count)
+        Wb.Close()
+    End Sub
+
+    <Fact>
     Public Sub LoopUploadGroupsRowsByHeaderKeyAndRetries()
         Dim Wb = OpenUploadWorkbook()
         Dim Handler = Globals.ThisAddIn.WorkbooksCallTransaction(Wb)

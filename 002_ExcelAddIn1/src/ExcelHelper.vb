@@ -230,7 +230,7 @@ Public Module ExcelHelper
                         Throw New Exception("Error writing data from row " & Error_Row + 1 & " column " & Table.Columns(Error_Column).ColumnName & ". " & ex.Message)
                 End Select
             Catch ex2 As Exception
-
+                Throw
             End Try
         Finally
             arr = Nothing
@@ -295,11 +295,13 @@ Public Module ExcelHelper
             Try
                 If Error_Row = -1 Then
                     Throw New Exception("Error reading header and data types. " & ex.Message)
+                ElseIf Error_Row = -3 Then
+                    Throw New Exception("Error reading the worksheet. " & ex.Message)
                 Else
-                    Throw New Exception("Error rading data from row " & Error_Row + 1 & " column " & dt.Columns(Error_Column).ColumnName & ". " & ex.Message)
+                    Throw New Exception("Error rading data from row " & Error_Row + 1 & " column " & dt.Columns(Error_Column - 1).ColumnName & ". " & ex.Message)
                 End If
             Catch ex2 As Exception
-
+                Throw
             End Try
         Finally
             arr = Nothing

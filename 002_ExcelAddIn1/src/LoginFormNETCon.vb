@@ -220,7 +220,7 @@ Public Class LoginFormNETCon
     End Sub
 
     Private Sub TextBoxLanguage_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBoxLanguage.KeyPress
-        ' Only letters reach the field.
-        If Not Char.IsLetter(e.KeyChar) Then e.Handled = True
+        ' Only letters reach the field; code 8 is backspace and is allowed so letters can be deleted.
+        If Not Char.IsLetter(e.KeyChar) AndAlso Asc(e.KeyChar) <> 8 Then e.Handled = True
     End Sub
 End Class

@@ -177,7 +177,13 @@ Public Class SAPCallTransactionNETCon
 				MyMsg = (From m As MessageLine In MessageList Where m.Id = MessageTable.GetValue("MSGID").ToString And m.Number = MessageTable.GetValue("MSGNR").ToString).FirstOrDefault
 				If MyMsg IsNot Nothing Then
 					If MyMsg.IsSuccessMessage Then Result.OK = True
-					If Not String.IsNullOrWhiteSpace(MyMsg.RetryDelay) Then Result.RetryInMs = CType(MyMsg.RetryDelay, Integer)
+					If Not String.IsNullOrWhiteSpace(MyMsg.RetryDelay) Then
+						Try
+							Result.RetryInMs = CType(MyMsg.RetryDelay, Integer)
+						Catch ex As Exception
+
+						End Try
+					End If
 					' A suppressed message adds no text and no error or warning flag. Its success
 					' and retry settings above still apply.
 					If MyMsg.SupressMessage Then Continue For
@@ -249,7 +255,7 @@ Public Class SAPCallTransactionNETCon
 					Catch ex As Exception
 						OutMessage = "No message found"
 						MessageTemplate = OutMessage
-						Return Result
+						Throw
 					End Try
 					' Only the TEXT field was requested, so WA of the first DATA row is the
 					' message template.
@@ -293,7 +299,11 @@ Public Class SAPCallTransactionNETCon
 						MessageAdded = True
 					End If
 				Catch
-
+					' The text could not be read (lookup failed or no T100 row): the message still
+					' counts by its type, and the next message is read.
+					Result.MessageText &= "No message found "
+					If MessageTable.GetValue("MSGTYP").ToString = "E" Then Result.OK = False
+					If MessageTable.GetValue("MSGTYP").ToString = "W" Then Result.Warning = True
 				End Try
 			End If
 		Next

@@ -177,7 +177,8 @@ Public Class SAP_RFC_clientNETCon
                             dataType = Func.metadata(fieldname).dataType
                             If dataType = RfcDataType.STRUCTURE Then RfcStructure = Func.GetStructure(fieldname)
                         Catch ex As Exception
-                            'skip
+                            'skip; GetValue then reads nothing from an earlier structure
+                            RfcStructure = Nothing
                         End Try
                     Case "GetTable"
                         Try
@@ -187,7 +188,9 @@ Public Class SAP_RFC_clientNETCon
                             ' Resetting RowCount makes each GetTable start reading at row 0.
                             RowCount = 0
                         Catch ex As Exception
-                            'Skip it
+                            'Skip it; the row steps then read nothing from an earlier table
+                            RfcTable = Nothing
+                            Action = Actions.GetTable
                         End Try
                     Case "GetTableRow"
                         Try

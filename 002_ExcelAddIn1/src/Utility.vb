@@ -33,6 +33,8 @@ Public Class Utility
                         Return (False)
                     End Try
                 End If
+                ' Each non-matching property is released as the loop moves on.
+                ReleaseComObject(DocProperty)
             Next
             Return (False)
         Catch ex As Exception
