@@ -155,6 +155,49 @@ Public Class FullFunctionTests
                          Steps.Select(Function(s) s.Name & "|" & s.BAPIName & "|" & s.Description))
             Assert.Equal({"QUERY_TABLE", "DELIMITER"}, Steps(0).ImportList.Select(Function(p) p.Name))
             Assert.Equal(OrderRoles, Roles(Steps(1)))
+
+            ' A part id that names no part is reported on reopen, and the workbook gets no handler.
+            ExcelHelper.Cell(Wb.Worksheets("Parameters"), 1, 1).Value = "{" & Guid.Empty.ToString() & "}"
+            Messages = Answer(Sub() Wb = Reopen(Wb))
+            Assert.Contains(Messages, Function(m) m.StartsWith("Error loading File Definition."))
+            Assert.False(Globals.ThisAddIn.WorkbooksFullFunction.ContainsKey(Wb))
+        Finally
+            Close(Wb)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J15_ARenameMoveOrDeleteAloneCanBeSaved()
+        Dim Wb = OpenDefinitionWorkbook()
+        Dim Edit = Sub(Change As System.Action(Of FormFileDefinition))
+                       ClickRibbon("ButtonEditDef", Function(Form)
+                                                        Dim Editor = CType(Form, FormFileDefinition)
+                                                        Change(Editor)
+                                                        Assert.True(Editor.ButtonSave.Enabled)
+                                                        Return Press(Editor, "ButtonSave")
+                                                    End Function)
+                   End Sub
+        Try
+            Edit(Sub(Editor)
+                     For Each Name In {"A", "B", "C"}
+                         Press(Editor, "ButtonAdd")
+                         Type(Editor.TextBoxName, Name)
+                     Next
+                 End Sub)
+            Edit(Sub(Editor) Type(Editor.TextBoxName, "First"))
+            Edit(Sub(Editor)
+                     Editor.ListBoxActions.SelectedIndex = 2
+                     Press(Editor, "ButtonMoveUp")
+                 End Sub)
+            Edit(Sub(Editor)
+                     Editor.ListBoxActions.SelectedIndex = 0
+                     Press(Editor, "ButtonMoveDown")
+                 End Sub)
+            Edit(Sub(Editor)
+                     Editor.ListBoxActions.SelectedIndex = 2
+                     Press(Editor, "ButtonDelete")
+                 End Sub)
+            Assert.Equal({"C", "First"}, XDocument.Parse(DefinitionPart(Wb)).Descendants().Where(Function(e) e.Name.LocalName = "Name").Select(Function(e) e.Value))
         Finally
             Close(Wb)
         End Try

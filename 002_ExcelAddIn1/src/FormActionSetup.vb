@@ -199,8 +199,6 @@ Public Class FormActionSetup
         ListBoxSteps.DataSource = ExecutionSteps
         ListBoxSteps.DisplayMember = "Name"
         ListBoxSteps.SelectedItem = NewExecution
-        AnythingChanged = True
-        ButtonSave.Enabled = True
 
     End Sub
 

@@ -37,31 +37,13 @@ Public Class FormAddAction
             ' type.
             Me.Active.DataBindings.Add(New Binding("Value", Me.BindingSource1.Current, "Active", True))
 
-            'for dev add BAPI
-            Dim NewStepBapi As ExecutionStepBAPI = New ExecutionStepBAPI
-            NewStepBapi.Name = "New BAPI Step"
-            NewStepBapi.Description = "This is the text for the decription"
-
-            ' Steps are added to the caller's action object itself.
-            Me.NewAction.ExecutionSteps.Add(NewStepBapi)
-
-            Dim NewStepBapi1 As ExecutionStepBAPI = New ExecutionStepBAPI
-            NewStepBapi1.ActionFieldId = 1
-            NewStepBapi1.Name = "New BAPI Step 1"
-            NewStepBapi1.Description = "This is the text for the decription 1 "
-            Me.NewAction.ExecutionSteps.Add(NewStepBapi1)
-
-            Dim NewStepBapi2 As ExecutionStepBAPI = New ExecutionStepBAPI
-            NewStepBapi2.ActionFieldId = 1
-            NewStepBapi2.Name = "New BAPI Step 2"
-            NewStepBapi2.Description = "This is the text for the decription 2"
-            Me.NewAction.ExecutionSteps.Add(NewStepBapi2)
-
             Me.ActionName.Select()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Action")
         End Try
+        ' From here on a change of the action is the user's.
+        Me._loading = False
 
     End Sub
 

@@ -187,6 +187,8 @@ Public Class FormFileDefinition
         ListBoxActions.DisplayMember = "Name"
 
         ListBoxActions.SelectedIndex = Index + 1
+        AnythingChanged = True
+        ButtonSave.Enabled = True
     End Sub
 
     Private Sub ButtonMoveUp_Click(sender As Object, e As EventArgs) Handles ButtonMoveUp.Click
@@ -214,6 +216,8 @@ Public Class FormFileDefinition
         ListBoxActions.DataSource = Me.FileDefinition.Actions
         ListBoxActions.DisplayMember = "Name"
         ListBoxActions.SelectedIndex = Index - 1
+        AnythingChanged = True
+        ButtonSave.Enabled = True
     End Sub
 
     Private Sub ButtonDelete_Click(sender As Object, e As EventArgs) Handles ButtonDelete.Click
@@ -239,6 +243,8 @@ Public Class FormFileDefinition
                 ButtonMoveDown.Enabled = False
                 ButtonMoveUp.Enabled = False
             End If
+            AnythingChanged = True
+            ButtonSave.Enabled = True
         End If
     End Sub
 
@@ -259,6 +265,11 @@ Public Class FormFileDefinition
 
     Private Sub TextBoxName_TextChanged(sender As Object, e As EventArgs) Handles TextBoxName.TextChanged
         NameChanged = True
+        ' Filling the box for a newly selected action changes nothing; only a typed name differs from it.
+        If TextBoxName.Text <> DirectCast(ListBoxActions.SelectedItem, Action)?.Name Then
+            AnythingChanged = True
+            ButtonSave.Enabled = True
+        End If
     End Sub
 
     Private Sub TextBoxDescription_TextChanged(sender As Object, e As EventArgs) Handles TextBoxDescription.TextChanged

@@ -148,6 +148,7 @@ Partial Public Class FullFunctionWorkbookHandler
             Call Me.LoadFileDef()
 
         End If
+        Call Form.Dispose()
     End Sub
 
 #End Region
@@ -267,7 +268,7 @@ Partial Public Class FullFunctionWorkbookHandler
 
             Call ReleaseComObject(Fnt)
             Call ReleaseComObject(Rgn)
-            Call ReleaseComObject(WksSheets)
+            Call ReleaseComObject(Wks)
             Call ReleaseComObject(WksSheets)
 
         End Try
@@ -410,6 +411,10 @@ Partial Public Class FullFunctionWorkbookHandler
             End If
 
         Catch ex As Exception
+
+            Throw ex
+
+        Finally
 
             Call ReleaseComObject(Rng)
             Call ReleaseComObject(Part)
