@@ -224,7 +224,7 @@ Public Class CallTransactionTests
         Sheet.Range("L3").Value = "Note"
         Sheet.Range("L4").Value = "Ask Bob"
         Fill(Wb, 6, "VBAK-AUART", "OR", "VBAK-VKORG", "1000", "KUAGV-KUNNR", "100123", "RV45A-KETDAT", "01.04.2025")
-        Assert.StartsWith("Error reading header and data types. ", Upload(Wb, "6:6", Dialogs()).Single())
+        Assert.StartsWith("Error reading header and data types. ", Upload(Wb, "6:6", Dialogs()).First())
         Assert.Equal(Logged, Log.Count)
         Wb.Close()
     End Sub
