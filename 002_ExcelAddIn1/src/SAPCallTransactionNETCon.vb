@@ -177,13 +177,7 @@ Public Class SAPCallTransactionNETCon
 				MyMsg = (From m As MessageLine In MessageList Where m.Id = MessageTable.GetValue("MSGID").ToString And m.Number = MessageTable.GetValue("MSGNR").ToString).FirstOrDefault
 				If MyMsg IsNot Nothing Then
 					If MyMsg.IsSuccessMessage Then Result.OK = True
-					If Not String.IsNullOrWhiteSpace(MyMsg.RetryDelay) Then
-						Try
-							Result.RetryInMs = CType(MyMsg.RetryDelay, Integer)
-						Catch ex As Exception
-
-						End Try
-					End If
+					If IsNumeric(MyMsg.RetryDelay) Then Result.RetryInMs = CType(MyMsg.RetryDelay, Integer)
 					' A suppressed message adds no text and no error or warning flag. Its success
 					' and retry settings above still apply.
 					If MyMsg.SupressMessage Then Continue For
