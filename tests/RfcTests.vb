@@ -17,8 +17,8 @@ Public Class RfcTests
         "AddTable|ITEMS", "AddTableRow||||S", "AddValue|MATERIAL||Material|D", "AddValue|QUANTITY||Quantity|D",
         "Execute|Z_ORDER_CREATE|||E", "GetImport|ORDER_NUMBER", "GetValue|||OrderNumber", "GetImport|RETURN", "GetValue|MESSAGE||Result"}
 
-    ' Data columns from A, header row 5: A is the message column, B is found through the name Header<DataName>.
-    Private Shared ReadOnly DataNames As String() = {"MessageFromSAP", "HeaderSoldTo", "PurchNo", "ReqDate", "Material", "Quantity", "OrderNumber", "Result"}
+    ' Data columns from A, header row 5: A is the message column, B and G are found through the name Header<DataName>.
+    Private Shared ReadOnly DataNames As String() = {"MessageFromSAP", "HeaderSoldTo", "PurchNo", "ReqDate", "Material", "Quantity", "HeaderOrderNumber", "Result"}
 
     Public Sub New()
         TestHost.UseSapConnection()
@@ -65,7 +65,7 @@ Public Class RfcTests
     End Function
 
     Private Shared Function Column(Data As Excel.Worksheet, Row As Integer, DataName As String) As String
-        Return ExcelHelper.CellValueString(Data, Row, Array.IndexOf(DataNames, DataName) + 1)
+        Return ExcelHelper.CellValueString(Data, Row, Array.FindIndex(DataNames, Function(n) n = DataName OrElse n = "Header" & DataName) + 1)
     End Function
 
     Private Shared Function Colour(Data As Excel.Worksheet, Row As Integer) As Integer
@@ -101,6 +101,27 @@ Public Class RfcTests
             Close(Wb)
         End Try
     End Sub
+
+    <Fact(Timeout:=60000)>
+    Public Async Function J13_UploadEndsWhenTheUserTurnsToAnotherSheetDuringTheCall() As Task
+        Dim Wb = OpenRfcWorkbook(Steps(OrderSteps), {"100123", "PO-1", New Date(2025, 4, 1), "M-1", 2})
+        Dim Notes As Excel.Worksheet = Wb.Worksheets.Add()
+        Notes.Name = "Notes"
+        Dim Data As Excel.Worksheet = Wb.Worksheets("Data")
+        Data.Activate()
+        App.Selection = Data.Range("B6")
+        Try
+            ' The message cell can't be selected once Notes is the active sheet.
+            Await Task.Run(Sub() ClickRibbon("ButtonExecuteRFC", Function(Form)
+                                                                    If Not LogOn(Form) Then Return False
+                                                                    Notes.Activate()
+                                                                    Return True
+                                                                End Function))
+            Assert.True(App.Interactive)
+        Finally
+            Close(Wb)
+        End Try
+    End Function
 
     <Fact>
     Public Sub J14_EditAddsAndDeletesStepsThatTheNextUploadRunsAndCancelDropsEdits()
@@ -140,6 +161,32 @@ Public Class RfcTests
             Dim Data = Run(Wb, "B6")
             Assert.Matches("^Order \d+ for 100123 created with 1 items$", Column(Data, 6, "Result"))
             Assert.Equal("", Column(Data, 6, "OrderNumber"))
+        Finally
+            Close(Wb)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HeadersWrittenFromTheStepsTakeTheUploadAndStayWhenWrittenAgain()
+        Dim Wb = OpenRfcWorkbook(Steps(OrderSteps.Take(12)))
+        Dim Data As Excel.Worksheet = Wb.Worksheets("Data")
+        ' The data sheet starts without columns.
+        Data.Range("A1:H1").EntireColumn.Delete()
+        Dim WriteHeaders = Sub() Answer(Sub() Globals.ThisAddIn.WorkbooksRFC(Wb).WriteDataHeaders(True), Function(Form) Press(Form, "OK"))
+        Try
+            WriteHeaders()
+            Dim Values = {"SoldTo|100123", "PurchNo|PO-1", "ReqDate|20250401", "Material|M-1", "Quantity|2"}
+            For Each Value In Values
+                ExcelHelper.Cell(Data, 6, Data.Range("Header" & Value.Split("|"c)(0)).Column).Value = Value.Split("|"c)(1)
+            Next
+            Run(Wb, "A6")
+            ' The five data columns, then the message column.
+            Assert.Equal(6, Data.Range("MessageFromSAP").Column)
+            Assert.Equal("SAP RFC Call completed", ExcelHelper.CellValueString(Data, 6, 6))
+
+            WriteHeaders()
+            Assert.Equal(6, Data.Range("MessageFromSAP").Column)
+            Assert.Equal(Values, Values.Select(Function(v) v.Split("|"c)(0) & "|" & ExcelHelper.CellValueString(Data, 6, Data.Range("Header" & v.Split("|"c)(0)).Column)))
         Finally
             Close(Wb)
         End Try

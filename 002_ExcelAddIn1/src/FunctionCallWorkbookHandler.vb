@@ -150,7 +150,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
             Names = WksData.Names
 
             ' Names scoped to the Data sheet come back prefixed with the sheet name. The prefix is
-            ' stripped to get the field name.
+            ' stripped to get the step's DataName.
             For Each ExistingNamedRange In Names
                 Dim CurrentRange As Microsoft.Office.Interop.Excel.Range = Nothing
                 Try
@@ -173,11 +173,11 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                         If CurrentRange.Column > MaxHeaderColumn Then MaxHeaderColumn = CurrentRange.Column
                         ExistingHeaders.Add(FieldName, CurrentRange)
 
-                        Dim CurrentFieldStep = (From b In FunctionStepsList Where b.FieldName = FieldName).Select(Function(b) b).SingleOrDefault
+                        Dim CurrentFieldStep = (From b In FunctionStepsList Where b.DataName = FieldName).Select(Function(b) b).SingleOrDefault
 
                         ' A column is deleted when its field is no longer in the step list or is
                         ' no longer a data field. SingleOrDefault throws if two steps share the
-                        ' field name, and the outer Catch then skips that name.
+                        ' DataName, and the outer Catch then skips that name.
                         If CurrentFieldStep Is Nothing OrElse CurrentFieldStep.IsDataField = False Then
 
                             'Deletes all not found parameters and parameters which should no longer be fields, unless they have to keep the label
@@ -199,13 +199,12 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
 
                         End If
 
+                    ElseIf ExistingNamedRange.Name = "Data!MessageFromSAP" Then
                         'Unless it is the message field, then deletion is not necessary because the messages will always be written
-                        If ExistingNamedRange.Name = "Data!MessageFromSAP" Then
-                            CurrentRange = ExistingNamedRange.RefersToRange
-                            MessageCellColumn = CurrentRange.Column
-                            MessageCellRow = CurrentRange.Row
-                            FirstMessageCell = CurrentRange
-                        End If
+                        CurrentRange = ExistingNamedRange.RefersToRange
+                        MessageCellColumn = CurrentRange.Column
+                        MessageCellRow = CurrentRange.Row
+                        FirstMessageCell = CurrentRange
 
                     End If
 
@@ -235,6 +234,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                     FirstMessageCell = ExcelHelper.Cell(WksData, 5, 1)
                     FirstMessageCell.Value = "Message from upload to SAP"
                     ExistingNamedRange = Names.Add("Data!MessageFromSAP", FirstMessageCell)
+                    MessageCellRow = FirstMessageCell.Row
 
                     ''Set interior to red
                     InsertInterior = FirstMessageCell.Interior
@@ -258,8 +258,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                 Dim FunctionStepLine As FunctionStepLine = FunctionStepsList(X)
 
                 ' A column is added only for data fields that are not skipped, not fixed, and not
-                ' already present. ExistingHeaders is looked up by DataName here, but it was
-                ' filled by field name.
+                ' already present. ExistingHeaders is looked up by DataName.
                 If FunctionStepLine.IsDataField = True And FunctionStepLine.Skip = False And ExistingHeaders.ContainsKey(FunctionStepLine.DataName) = False _
                     And FunctionStepLine.IsFixedValue = False Then
 
@@ -281,6 +280,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
 
                         InsertHeaderCell = ExcelHelper.Cell(WksData, MessageCellRow, InsertRange.Column - 1)
                         InsertHeaderCell.Value = FunctionStepLine.FieldName & vbLf & FunctionStepLine.Text
+                        ExistingNamedRange = Names.Add("Data!Header" & FunctionStepLine.DataName, InsertHeaderCell)
 
                         MaxHeaderColumn += 1
 
@@ -317,8 +317,8 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
             Try
                 If RegenerateAll = False Then
 
-                    ' An empty step list makes First throw here. The surrounding Catch swallows
-                    ' it, so then no description is written and nothing is saved.
+                    ' An empty step list makes First throw here. The error is passed on to the
+                    ' caller, so then no description is written and nothing is saved.
                     Dim XName As String = InputBox("Please enter a description for this template", , FunctionStepsList.First.IsFixedValue & " enter your own description here")
 
                     WksCell = WksData.Range(HEADER1_CELL)
@@ -372,6 +372,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                 End If
 
             Catch ex As Exception
+                Throw ex
             Finally
                 Utility.ReleaseComObject(WksCell2)
                 Utility.ReleaseComObject(WksCell)
@@ -379,6 +380,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
             End Try
 
         Catch ex As Exception
+            Throw ex
 
         Finally
             ' Only the named ranges collected in ExistingHeaders are released here. Ranges deleted
@@ -822,6 +824,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
 
 
         Catch ex As Exception
+            BackgroundWorkWait = False
             Throw ex
         Finally
             Utility.ReleaseComObject(InteriorCell)
@@ -844,7 +847,11 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                         Dim DataCell As Microsoft.Office.Interop.Excel.Range = Nothing
 
                         Try
-                            DataRange = WksData.Range(ReturnFunctionStep.DataName)
+                            Try
+                                DataRange = WksData.Range(ReturnFunctionStep.DataName)
+                            Catch ex As Exception
+                                DataRange = WksData.Range("Header" & ReturnFunctionStep.DataName)
+                            End Try
                             DataCell = ExcelHelper.Cell(WksData, RowNumber, DataRange.Column)
 
                             ' Values of type "D" are converted with CDate so that Excel stores a
@@ -923,6 +930,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
             WriteDataHeaders(True)
 
         Catch ex As Exception
+            ErrorLog.ShowMessageBoxAndWriteToLog(ex.StackTrace, ErrorLog.MessageClass.ApplicationError, "Error regenerating the data sheet. " & ex.Message)
 
         Finally
             App.DisplayAlerts = True
