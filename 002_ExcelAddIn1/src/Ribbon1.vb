@@ -41,6 +41,7 @@ Public Class Ribbon1
             wb = Globals.ThisAddIn.Application.ActiveWorkbook
             Globals.ThisAddIn.WorkbooksCallTransaction(wb).RegenerateDataSheet(Nothing, Nothing)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Regenerate failed")
         Finally
             ReleaseComObject(wb)
             Globals.ThisAddIn.Application.Cursor = Excel.XlMousePointer.xlDefault
@@ -182,6 +183,7 @@ Public Class Ribbon1
             wb = Globals.ThisAddIn.Application.ActiveWorkbook
             Globals.ThisAddIn.WorkbooksRFC(wb).ShowEditScreen()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Edit function failed")
         Finally
             ReleaseComObject(wb)
         End Try
