@@ -333,6 +333,18 @@ Public Class CallTransactionTests
     End Sub
 
     <Fact>
+    Public Sub EditRecordingOfTheBareTemplateShowsAnEmptyTable()
+        TestHost.OnUiThread(AddressOf Host.Program.Start)
+        Dim Copy = Path.Combine(Folder, Guid.NewGuid().ToString("N") & ".xlsx")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EasyUploadTemplate.xlsx"), Copy)
+        Dim Wb = App.Workbooks.Open(Copy)
+        Dim Rows = -1
+        Edit(Of FormBDCTable)("ButtonEditRecording", Sub(F) Rows = F.DataGridView1.Rows.Count)
+        Assert.Equal(0, Rows)
+        Wb.Close()
+    End Sub
+
+    <Fact>
     Public Sub EditMessagesKeepsEditsAndDeletions()
         Dim Wb = OpenUploadWorkbook()
         Dim Sheet = CType(Wb.Worksheets("Messages"), Excel.Worksheet)

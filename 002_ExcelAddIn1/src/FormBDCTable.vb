@@ -73,8 +73,8 @@ Public Class FormBDCTable
         ' Every column name used below must match a BDCLine property. A missing one makes
         ' Columns() return Nothing, and the following line then fails.
         ' Through a BindingList over the same list (no new rows, as a plain list gives): Mono's grid lets the user
-        ' edit only a list that says it allows editing.
-        DataGridView1.DataSource = New System.ComponentModel.BindingList(Of BDCLine)(Me.BDCTable) With {.AllowNew = False}
+        ' edit only a list that says it allows editing. A workbook without a recording shows an empty grid.
+        DataGridView1.DataSource = New System.ComponentModel.BindingList(Of BDCLine)(If(Me.BDCTable, New List(Of BDCLine))) With {.AllowNew = False}
 
         DataGridView1.Columns("LineNum").HeaderText = "ID"
         DataGridView1.Columns("Text").HeaderText = "Description"
