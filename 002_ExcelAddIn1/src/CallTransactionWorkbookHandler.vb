@@ -343,7 +343,7 @@ Partial Public Class CallTransactionWorkbookHandler
                     FirstRowOfData.Insert()
 
                     'Name column again, should be easiest
-                    RangeMessageFromSAP = ExcelHelper.Cell(WksData, 5, 1)
+                    RangeMessageFromSAP = ExcelHelper.Cell(WksData, DEFAULTHEADERROW, 1)
                     RangeMessageFromSAP.Value = "Message from upload to SAP"
                     DataName = DataNames.Add("Data!MessageFromSAP", RangeMessageFromSAP)
 
@@ -1195,8 +1195,7 @@ Partial Public Class CallTransactionWorkbookHandler
     Public Sub Rename(ByVal NewFileName As String, Optional Path As String = Nothing)
 
         If String.IsNullOrWhiteSpace(Path) Then Path = Wb.Path
-        ' 51 is xlOpenXMLWorkbook, the same .xlsx format used by SaveAs elsewhere in this class.
-        Wb.SaveAs(System.IO.Path.Combine(Path, NewFileName), 51)
+        Wb.SaveAs(System.IO.Path.Combine(Path, NewFileName), Excel.XlFileFormat.xlOpenXMLWorkbook)
 
     End Sub
 

@@ -231,7 +231,7 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                     InsertRange.Insert()
 
                     ' The message cell sits in row 5 of the new column and is colored red.
-                    FirstMessageCell = ExcelHelper.Cell(WksData, 5, 1)
+                    FirstMessageCell = ExcelHelper.Cell(WksData, DEFAULTHEADERROW, 1)
                     FirstMessageCell.Value = "Message from upload to SAP"
                     ExistingNamedRange = Names.Add("Data!MessageFromSAP", FirstMessageCell)
                     MessageCellRow = FirstMessageCell.Row
