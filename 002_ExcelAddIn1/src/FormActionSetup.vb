@@ -164,7 +164,7 @@ Public Class FormActionSetup
             Dim ExecutionUpdated As ExecutionStepBAPI = ListBoxSteps.SelectedItem
             ' The setup dialog edits the step in place. Taking a copy first lets a cancel put the
             ' unedited step back at the same index.
-            Dim Clone As ExecutionStepBAPI = DirectCast(Utility.Clone(ExecutionUpdated), ExecutionStepBAPI)
+            Dim Clone As ExecutionStepBAPI = Utility.Clone(ExecutionUpdated)
             Dim FormExecution = New FormExecutionStepBAPISetup(ExecutionUpdated, DataFieldList, ParameterList)
             FormExecution.ShowDialog()
             If FormExecution.AcceptChanges = True Then

@@ -401,7 +401,7 @@ Public Class FormBDCTable1
                     e.Cancel = True
 
                     ' This row error text is displayed because ShowRowErrors is on.
-                    CType(e, GridViewCellCancelEventArgs).Row.ErrorText = "Validation Error: The values in this column must be equal to values in the ID Column!"
+                    e.Row.ErrorText = "Validation Error: The values in this column must be equal to values in the ID Column!"
                     Me.ShowCellinError(DataGridView1.CurrentCell, True, "Validation Error: The values in this column must be equal to values in the ID Column!")
                 End If
             End If

@@ -103,8 +103,7 @@ Public Class FunctionCallMetadata
         Dim Result As New List(Of RfcParameterImport)
         Dim info As RfcFunctionMetadata
         Try
-            Dim RR As RfcRepository = Destination.Repository
-            info = RR.GetFunctionMetadata(FunctionName)
+            info = Destination.Repository.GetFunctionMetadata(FunctionName)
             For i = 0 To info.ParameterCount - 1
                 If info(i).Direction = RfcDirection.IMPORT Then
                     Dim SingelOrDefault As RfcParameterImport
@@ -112,8 +111,7 @@ Public Class FunctionCallMetadata
                     ' the same name, and a Nothing Original throws too.
                     SingelOrDefault = Original.Where(Function(p) p.Name = info(i).Name).Select(Function(p) p).SingleOrDefault
                     If SingelOrDefault Is Nothing Then
-                        Dim New1 As RfcParameterImport = New RfcParameterImport(info(i))
-                        Result.Add(New1)
+                        Result.Add(New RfcParameterImport(info(i)))
                     Else
                         ' Mutates the same instance still held in Original.
                         SingelOrDefault.Refresh(info(i))
@@ -135,15 +133,13 @@ Public Class FunctionCallMetadata
         Dim Result As New List(Of RfcParameterExport)
         Dim info As RfcFunctionMetadata
         Try
-            Dim RR As RfcRepository = Destination.Repository
-            info = RR.GetFunctionMetadata(FunctionName)
+            info = Destination.Repository.GetFunctionMetadata(FunctionName)
 
             For i = 0 To info.ParameterCount - 1
                 If info(i).Direction = RfcDirection.EXPORT Then
                     Dim SingelOrDefault As RfcParameterExport = Original.Where(Function(p) p.Name = info(i).Name).Select(Function(p) p).SingleOrDefault
                     If SingelOrDefault Is Nothing Then
-                        Dim New1 As RfcParameterExport = New RfcParameterExport(info(i))
-                        Result.Add(New1)
+                        Result.Add(New RfcParameterExport(info(i)))
                     Else
                         SingelOrDefault.Refresh(info(i))
                         Result.Add(SingelOrDefault)
