@@ -31,7 +31,7 @@ Partial Class FormFileDefinition1
         Me.CommandBarSeparator2 = New Telerik.WinControls.UI.CommandBarSeparator()
         Me.ButtonClose = New Telerik.WinControls.UI.RadButtonElement()
         Me.CommandBarSeparator3 = New Telerik.WinControls.UI.CommandBarSeparator()
-        Me.Addrow = New Telerik.WinControls.UI.RadCommandBar()
+        Me.RadCommandBar1 = New Telerik.WinControls.UI.RadCommandBar()
         Me.CommandBarRowElement1 = New Telerik.WinControls.UI.CommandBarRowElement()
         Me.CommandBarStripElement1 = New Telerik.WinControls.UI.CommandBarStripElement()
         Me.CommandBarButton1 = New Telerik.WinControls.UI.CommandBarButton()
@@ -49,7 +49,7 @@ Partial Class FormFileDefinition1
         CType(Me.Actions, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.Actions.MasterTemplate, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.RadStatusStrip1, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.Addrow, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.RadCommandBar1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -113,16 +113,16 @@ Partial Class FormFileDefinition1
         Me.CommandBarSeparator3.TextRenderingHint = System.Drawing.Text.TextRenderingHint.SystemDefault
         Me.CommandBarSeparator3.VisibleInOverflowMenu = False
         '
-        'Addrow
+        'RadCommandBar1
         '
-        Me.Addrow.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.Addrow.Location = New System.Drawing.Point(0, 0)
-        Me.Addrow.Name = "Addrow"
-        Me.Addrow.Rows.AddRange(New Telerik.WinControls.UI.CommandBarRowElement() {Me.CommandBarRowElement1})
-        Me.Addrow.Size = New System.Drawing.Size(973, 45)
-        Me.Addrow.TabIndex = 6
-        Me.Addrow.Text = "RadCommandBar1"
-        Me.Addrow.ThemeName = "Office2013Light"
+        Me.RadCommandBar1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.RadCommandBar1.Location = New System.Drawing.Point(0, 0)
+        Me.RadCommandBar1.Name = "RadCommandBar1"
+        Me.RadCommandBar1.Rows.AddRange(New Telerik.WinControls.UI.CommandBarRowElement() {Me.CommandBarRowElement1})
+        Me.RadCommandBar1.Size = New System.Drawing.Size(973, 45)
+        Me.RadCommandBar1.TabIndex = 6
+        Me.RadCommandBar1.Text = "RadCommandBar1"
+        Me.RadCommandBar1.ThemeName = "Office2013Light"
         '
         'CommandBarRowElement1
         '
@@ -258,7 +258,7 @@ Partial Class FormFileDefinition1
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(973, 588)
-        Me.Controls.Add(Me.Addrow)
+        Me.Controls.Add(Me.RadCommandBar1)
         Me.Controls.Add(Me.Actions)
         Me.Controls.Add(Me.RadStatusStrip1)
         Me.Name = "FormFileDefinition1"
@@ -269,7 +269,7 @@ Partial Class FormFileDefinition1
         CType(Me.Actions.MasterTemplate, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.Actions, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.RadStatusStrip1, System.ComponentModel.ISupportInitialize).EndInit()
-        CType(Me.Addrow, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.RadCommandBar1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
@@ -283,7 +283,7 @@ Partial Class FormFileDefinition1
     Friend WithEvents CommandBarSeparator2 As Telerik.WinControls.UI.CommandBarSeparator
     Friend WithEvents ButtonClose As Telerik.WinControls.UI.RadButtonElement
     Friend WithEvents CommandBarSeparator3 As Telerik.WinControls.UI.CommandBarSeparator
-    Friend WithEvents Addrow As Telerik.WinControls.UI.RadCommandBar
+    Friend WithEvents RadCommandBar1 As Telerik.WinControls.UI.RadCommandBar
     Friend WithEvents CommandBarRowElement1 As Telerik.WinControls.UI.CommandBarRowElement
     Friend WithEvents CommandBarStripElement1 As Telerik.WinControls.UI.CommandBarStripElement
     Friend WithEvents CommandBarButton1 As Telerik.WinControls.UI.CommandBarButton

@@ -263,8 +263,7 @@ Public Class FormFileDefinition1
 
 
     ''' <summary>
-    ''' Addrow is the whole command bar, not the New button, which is CommandBarButton1. The only
-    ''' call, on selection change, passes False.
+    ''' The only call, on selection change, passes False.
     ''' </summary>
     Private Sub DataRules(state As Boolean)
         If state Then
