@@ -334,13 +334,13 @@ Partial Public Class CallTransactionWorkbookHandler
             '-----------------------------------------------------------------
             If RowIndex_MessageFromSAP = 0 Then
                 Dim FirstCell As Excel.Range = Nothing
-                Dim FirstRowOfData As Excel.Range = Nothing
-                Dim FirstColumnInSheet As Excel.Interior = Nothing
+                Dim FirstColumn As Excel.Range = Nothing
+                Dim MessageHeaderInterior As Excel.Interior = Nothing
                 Try
                     'Add column at left
                     FirstCell = ExcelHelper.Cell(WksData, 1, 1)
-                    FirstRowOfData = FirstCell.EntireColumn
-                    FirstRowOfData.Insert()
+                    FirstColumn = FirstCell.EntireColumn
+                    FirstColumn.Insert()
 
                     'Name column again, should be easiest
                     RangeMessageFromSAP = ExcelHelper.Cell(WksData, DEFAULTHEADERROW, 1)
@@ -350,13 +350,13 @@ Partial Public Class CallTransactionWorkbookHandler
                     ColumnIndex_MessageFromSAP = 1
                     RowIndex_MessageFromSAP = RangeMessageFromSAP.Row
 
-                    FirstColumnInSheet = RangeMessageFromSAP.Interior
-                    FirstColumnInSheet.ColorIndex = 3 'Red
+                    MessageHeaderInterior = RangeMessageFromSAP.Interior
+                    MessageHeaderInterior.ColorIndex = 3 'Red
                 Catch ex As Exception
                     'Continue
                 Finally
-                    Utility.ReleaseComObject(FirstColumnInSheet)
-                    Utility.ReleaseComObject(FirstRowOfData)
+                    Utility.ReleaseComObject(MessageHeaderInterior)
+                    Utility.ReleaseComObject(FirstColumn)
                     Utility.ReleaseComObject(FirstCell)
                 End Try
             End If
@@ -372,15 +372,15 @@ Partial Public Class CallTransactionWorkbookHandler
 
                     'Header does not exist in sheet: regenerate
                     '-------------------------------------------
-                    Dim ColToBeRemoved As Excel.Range = Nothing
+                    Dim MessageColumnCell As Excel.Range = Nothing
                     Dim ColToBeInserted As Excel.Range = Nothing
                     Dim HeaderCell As Excel.Range = Nothing
                     Dim Interior As Excel.Interior = Nothing
 
                     Try
-                        ColToBeRemoved = ExcelHelper.Cell(WksData, 1, ColumnIndex_MessageFromSAP)
+                        MessageColumnCell = ExcelHelper.Cell(WksData, 1, ColumnIndex_MessageFromSAP)
 
-                        ColToBeInserted = ColToBeRemoved.EntireColumn
+                        ColToBeInserted = MessageColumnCell.EntireColumn
 
                         ColToBeInserted.Insert()
 
@@ -412,7 +412,7 @@ Partial Public Class CallTransactionWorkbookHandler
                         Utility.ReleaseComObject(Interior)
                         Utility.ReleaseComObject(HeaderCell)
                         Utility.ReleaseComObject(ColToBeInserted)
-                        Utility.ReleaseComObject(ColToBeRemoved)
+                        Utility.ReleaseComObject(MessageColumnCell)
                         'Do not release HeaderRangeinSheet
                     End Try
                 End If

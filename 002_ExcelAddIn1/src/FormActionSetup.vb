@@ -30,7 +30,7 @@ Public Class FormActionSetup
 
     End Sub
 
-    Private Sub FormFileDefinition_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FormActionSetup_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         If ExecutionSteps IsNot Nothing AndAlso ExecutionSteps.Count > 0 Then
 

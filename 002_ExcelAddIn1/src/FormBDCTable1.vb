@@ -859,9 +859,9 @@ Public Class FormBDCTable1
     Private Sub InsertRow_Click(sender As Object, e As EventArgs) Handles InsertRow.Click
         If DataGridView1.CurrentRow IsNot Nothing Then
             Dim SavedRow As Integer = DataGridView1.CurrentRow.Index
-            Dim dd As New BDCLine()
-            dd.LineNum = GetNewLineNum()
-            BDCTable.Add(dd)
+            Dim NewLine As New BDCLine()
+            NewLine.LineNum = GetNewLineNum()
+            BDCTable.Add(NewLine)
             DataGridView1.DataSource = Nothing
             ' The new line is appended to the end of BDCTable. Ordering the binding by LineNum is
             ' what places it above the current row.

@@ -106,16 +106,16 @@ Public Class FunctionCallMetadata
             info = Destination.Repository.GetFunctionMetadata(FunctionName)
             For i = 0 To info.ParameterCount - 1
                 If info(i).Direction = RfcDirection.IMPORT Then
-                    Dim SingelOrDefault As RfcParameterImport
+                    Dim ExistingParameter As RfcParameterImport
                     ' Matches by Name. SingleOrDefault throws if Original holds two entries with
                     ' the same name, and a Nothing Original throws too.
-                    SingelOrDefault = Original.Where(Function(p) p.Name = info(i).Name).Select(Function(p) p).SingleOrDefault
-                    If SingelOrDefault Is Nothing Then
+                    ExistingParameter = Original.Where(Function(p) p.Name = info(i).Name).Select(Function(p) p).SingleOrDefault
+                    If ExistingParameter Is Nothing Then
                         Result.Add(New RfcParameterImport(info(i)))
                     Else
                         ' Mutates the same instance still held in Original.
-                        SingelOrDefault.Refresh(info(i))
-                        Result.Add(SingelOrDefault)
+                        ExistingParameter.Refresh(info(i))
+                        Result.Add(ExistingParameter)
                     End If
 
                 End If
@@ -137,12 +137,12 @@ Public Class FunctionCallMetadata
 
             For i = 0 To info.ParameterCount - 1
                 If info(i).Direction = RfcDirection.EXPORT Then
-                    Dim SingelOrDefault As RfcParameterExport = Original.Where(Function(p) p.Name = info(i).Name).Select(Function(p) p).SingleOrDefault
-                    If SingelOrDefault Is Nothing Then
+                    Dim ExistingParameter As RfcParameterExport = Original.Where(Function(p) p.Name = info(i).Name).Select(Function(p) p).SingleOrDefault
+                    If ExistingParameter Is Nothing Then
                         Result.Add(New RfcParameterExport(info(i)))
                     Else
-                        SingelOrDefault.Refresh(info(i))
-                        Result.Add(SingelOrDefault)
+                        ExistingParameter.Refresh(info(i))
+                        Result.Add(ExistingParameter)
                     End If
 
                 End If

@@ -319,10 +319,10 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
 
                     ' An empty step list makes First throw here. The error is passed on to the
                     ' caller, so then no description is written and nothing is saved.
-                    Dim XName As String = InputBox("Please enter a description for this template", , FunctionStepsList.First.IsFixedValue & " enter your own description here")
+                    Dim UsersHeaderText As String = InputBox("Please enter a description for this template", , FunctionStepsList.First.IsFixedValue & " enter your own description here")
 
                     WksCell = WksData.Range(HEADER1_CELL)
-                    WksCell.Value = XName
+                    WksCell.Value = UsersHeaderText
 
                     If SkipWarning Then
                         WksCell2 = WksData.Range(HEADER2_CELL)
@@ -336,9 +336,9 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
                     ' Characters that are invalid in file names are replaced by spaces, so the
                     ' description can serve as the proposed file name.
                     For Each c In Path.GetInvalidFileNameChars
-                        XName = XName.Replace(c, " ").Trim
+                        UsersHeaderText = UsersHeaderText.Replace(c, " ").Trim
                     Next
-                    SaveFileDialog.FileName = XName
+                    SaveFileDialog.FileName = UsersHeaderText
                     SaveFileDialog.Filter = "Excel Workbook (*.xlsx)|*.xlsx"
                     ' When the stored directory setting compares False, it is seeded with the
                     ' user's Documents folder before the dialog opens.
@@ -359,9 +359,9 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
 
                     ' With RegenerateAll, only the description and the yellow-field note are
                     ' written. No save dialog is shown.
-                    Dim XName As String = InputBox("Please enter a description for this recording", , FunctionStepsList.First.IsFixedValue & " enter your own description here")
+                    Dim UsersHeaderText As String = InputBox("Please enter a description for this recording", , FunctionStepsList.First.IsFixedValue & " enter your own description here")
                     WksCell = WksData.Range(HEADER1_CELL)
-                    WksCell.Value = XName
+                    WksCell.Value = UsersHeaderText
 
                     If SkipWarning Then
                         WksCell2 = WksData.Range(HEADER2_CELL)
@@ -388,8 +388,8 @@ Partial Public Class FunctionCallWorkbookHandler : Implements IDisposable
             Utility.ReleaseComObject(ExistingNamedRange)
             Utility.ReleaseComObject(Names)
 
-            For Each XRange In ExistingHeaders
-                Utility.ReleaseComObject(XRange.Value)
+            For Each Entry In ExistingHeaders
+                Utility.ReleaseComObject(Entry.Value)
             Next
 
         End Try

@@ -149,25 +149,25 @@ Public Class Ribbon1
         RunLicenseCheck()
         Try
             wb = Globals.ThisAddIn.Application.ActiveWorkbook
-            Dim val As OldWorkbookHandler = Globals.ThisAddIn.WorkbooksOld(wb)
+            Dim OldHandler As OldWorkbookHandler = Globals.ThisAddIn.WorkbooksOld(wb)
             CallTransactionWorkbookHandler.OpenNew()
-            Dim ct As CallTransactionWorkbookHandler = Globals.ThisAddIn.WorkbooksCallTransaction.Last.Value
+            Dim NewHandler As CallTransactionWorkbookHandler = Globals.ThisAddIn.WorkbooksCallTransaction.Last.Value
             Try
-                val.ReadBDC()
+                OldHandler.ReadBDC()
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Conversion failed")
                 Exit Sub
             End Try
-            ct.WriteMessages(New List(Of MessageLine))
+            NewHandler.WriteMessages(New List(Of MessageLine))
 
             Dim fileName As String = wb.Name
             Dim filePath As String = wb.Path
-            val.Rename("ZZ_OLD_" + fileName, Nothing)
+            OldHandler.Rename("ZZ_OLD_" + fileName, Nothing)
             System.IO.File.Delete(System.IO.Path.Combine(filePath, fileName))
-            ct.WriteBDC(val.BDCList)
-            ct.WriteDataHeaders(False, val.GetHeaderText(), System.IO.Path.Combine(filePath, fileName + "x"))
+            NewHandler.WriteBDC(OldHandler.BDCList)
+            NewHandler.WriteDataHeaders(False, OldHandler.GetHeaderText(), System.IO.Path.Combine(filePath, fileName + "x"))
             ReleaseComObject(wb)
-            val.Close()
+            OldHandler.Close()
             MsgBox("Successfully converted Easy Upload template to new RoboTransact template." + vbLf + vbLf + "The old file is renamed to:" + vbLf + "ZZ_OLD_" + fileName)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Conversion failed")

@@ -47,8 +47,8 @@ Public Class SAP_RFC_clientNETCon
     End Sub
 
     Private Sub CallRFCDoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
-        Dim EventArgs = CType(e.Argument, CallTransactionDoWorkEventArgs)
-        Dim Result = CallRFC(EventArgs.InputList, EventArgs.TargetMessageCell)
+        Dim Args = CType(e.Argument, CallTransactionDoWorkEventArgs)
+        Dim Result = CallRFC(Args.InputList, Args.TargetMessageCell)
 
         e.Result = Result
 

@@ -54,48 +54,48 @@ Public Class SapServices
                                            Where data.type.ToUpper = "SAPGUI"
 
                 For Each service As LandscapeService In landscapeConnections
-                    Dim sapSAP As New Connection
-                    sapSAP.Name = service.name
-                    sapSAP.MessageServer = String.Empty
+                    Dim serviceConnection As New Connection
+                    serviceConnection.Name = service.name
+                    serviceConnection.MessageServer = String.Empty
                     ' A service with no mode, or mode "0", is treated as load balanced, and its
                     ' server value is used as the logon group.
                     If Not service.modeSpecified Or service.mode = "0" Then
-                        sapSAP.UsesLoadBalancing = True
-                        sapSAP.LogonGroup = service.server
+                        serviceConnection.UsesLoadBalancing = True
+                        serviceConnection.LogonGroup = service.server
                         If Not _landScapeImport.Messageservers Is Nothing AndAlso _landScapeImport.Messageservers.Count >= 1 Then
                             ' The service's msid is matched against the message server uuid. If
                             ' nothing matches, MessageServer stays empty and SID is not set.
                             Dim landscapeMessageServer = _landScapeImport.Messageservers.Where(Function(m) m.uuid = service.msid)
                             If Not landscapeMessageServer Is Nothing And landscapeMessageServer.Count >= 1 Then
-                                sapSAP.MessageServer = landscapeMessageServer.FirstOrDefault.host
-                                sapSAP.SID = landscapeMessageServer.FirstOrDefault.name
+                                serviceConnection.MessageServer = landscapeMessageServer.FirstOrDefault.host
+                                serviceConnection.SID = landscapeMessageServer.FirstOrDefault.name
                             End If
                         End If
 
                     Else
-                        sapSAP.UsesLoadBalancing = False
-                        sapSAP.LogonGroup = String.Empty
-                        sapSAP.MessageServer = String.Empty
+                        serviceConnection.UsesLoadBalancing = False
+                        serviceConnection.LogonGroup = String.Empty
+                        serviceConnection.MessageServer = String.Empty
                         ' The server is read as host, colon, port. For example "host:3200" gives
                         ' host "host" and system number "00", the last two characters. A server
                         ' without a port is taken as the host alone.
                         If service.server.Contains(":") Then
-                            sapSAP.Host = service.server.Substring(0, service.server.IndexOf(":"))
-                            sapSAP.SystemNumber = Right(service.server, 2)
+                            serviceConnection.Host = service.server.Substring(0, service.server.IndexOf(":"))
+                            serviceConnection.SystemNumber = Right(service.server, 2)
                         Else
-                            sapSAP.Host = service.server
+                            serviceConnection.Host = service.server
                         End If
                     End If
                     If service.clientSpecified Then
                         ' The client is padded to three digits, so 1 becomes "001".
-                        sapSAP.Client = service.client.ToString.PadLeft(3, "0"c)
+                        serviceConnection.Client = service.client.ToString.PadLeft(3, "0"c)
                     End If
-                    sapSAP.Language = service.language
-                    sapSAP.UserName = String.Empty
+                    serviceConnection.Language = service.language
+                    serviceConnection.UserName = String.Empty
                     If Not service.user Is Nothing Then
-                        sapSAP.UserName = service.user
+                        serviceConnection.UserName = service.user
                     End If
-                    SAPServicesCollection.Add(sapSAP)
+                    SAPServicesCollection.Add(serviceConnection)
                 Next
             End If
             ' Retreive list of includes from provided file and recurse
@@ -180,15 +180,15 @@ Public Class SapServicesPicker
         End Try
     End Sub
     Private Sub SetUpServices()
-        Dim sapServices As RadDropDownList = Me.Connections
-        sapServices.DisplayMember = "Name"
-        sapServices.ValueMember = "Name"
-        sapServices.Text = "Select SAP Service....."
-        sapServices.DataSource = _services
+        Dim serviceDropDown As RadDropDownList = Me.Connections
+        serviceDropDown.DisplayMember = "Name"
+        serviceDropDown.ValueMember = "Name"
+        serviceDropDown.Text = "Select SAP Service....."
+        serviceDropDown.DataSource = _services
         ' Binding selects the first item by default, so the selection is cleared to force a real
         ' choice.
-        sapServices.SelectedIndex = -1 ' nothing initially
-        sapServices.ShowDropDown()
+        serviceDropDown.SelectedIndex = -1 ' nothing initially
+        serviceDropDown.ShowDropDown()
     End Sub
     Private Sub OK_Click(sender As Object, e As EventArgs) Handles OK.Click
         'Read the chosen value and assign it to a connection parent variable
