@@ -34,12 +34,6 @@ Public Class FullFunctionTests
         Return App.Workbooks.Open(File)
     End Function
 
-    Private Shared Sub Close(Wb As Excel.Workbook)
-        Dim File = Wb.FullName
-        Wb.Close()
-        IO.File.Delete(File)
-    End Sub
-
     ''' <summary>The XML of the part whose id Parameters!A1 holds, after checking it is the workbook's only part.</summary>
     Private Shared Function DefinitionPart(Wb As Excel.Workbook) As String
         Dim Id = ExcelHelper.CellValueString(Wb.Worksheets("Parameters"), 1, 1)

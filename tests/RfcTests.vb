@@ -72,12 +72,6 @@ Public Class RfcTests
         Return CInt(ExcelHelper.Cell(Data, Row, 1).Interior.ColorIndex)
     End Function
 
-    Private Shared Sub Close(Wb As Excel.Workbook)
-        Dim File = Wb.FullName
-        Wb.Close()
-        IO.File.Delete(File)
-    End Sub
-
     <Fact>
     Public Sub J13_UploadSelectionCreatesOneOrderPerHeaderKeyAndWritesResultsBack()
         Dim Wb = OpenRfcWorkbook(Steps(OrderSteps),

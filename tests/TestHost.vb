@@ -24,6 +24,13 @@ Public Module TestHost
         End Get
     End Property
 
+    ''' <summary>Closes a workbook a test made and deletes its file.</summary>
+    Public Sub Close(Wb As Excel.Workbook)
+        Dim File = Wb.FullName
+        Wb.Close()
+        IO.File.Delete(File)
+    End Sub
+
     Private UiThread As Control
 
     ''' <summary>The licence server stand-in, started before the add-in, which finds it through ROBO_LICENSE_SERVER.</summary>
